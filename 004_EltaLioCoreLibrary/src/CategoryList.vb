@@ -1,0 +1,45 @@
+Imports System.Data.SqlClient
+Imports CSLA.Data
+Imports EltaLio.Core.DataAccess
+
+<Serializable()> _
+Public Class CategoryList
+  Inherits BindableNameValueList
+
+#Region " Factory Methods "
+  Public Shared Function GetList() As CategoryList
+    Return CType(CSLA.DataPortal.Fetch(New Criteria), EltaLio.Core.Library.CategoryList)
+  End Function
+#End Region
+
+  <Serializable()> _
+  Private Class Criteria
+  End Class
+
+#Region " Constructors "
+  Protected Sub New()
+  End Sub  'New
+  Private Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
+    MyBase.New(info, context)
+  End Sub
+#End Region
+
+#Region " Private Methods "
+  Protected Overrides Sub DataPortal_Fetch(ByVal Criteria As Object)
+    Dim cmdStatement As SqlCommand
+    Dim dataConnection As New Connection(False)
+    cmdStatement = New SqlCommand("dbo.getAutoLooks")
+    cmdStatement.CommandType = CommandType.StoredProcedure
+    cmdStatement.Parameters.Add("@Type", "Category")
+    Dim dr As SafeDataReader = dataConnection.GetReader(cmdStatement)
+    Do While dr.Read
+      Add(dr.GetString("Description"), dr.GetString("Description"))
+    Loop
+    Add("", "")
+    ' close the data connection
+    dataConnection.CloseReader(dr)
+  End Sub
+
+#End Region
+
+End Class

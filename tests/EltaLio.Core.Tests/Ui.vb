@@ -1,0 +1,115 @@
+Imports System.Collections.Concurrent
+Imports System.Threading
+
+''' <summary>
+''' Test helper: runs the program's calls on one UI thread, as the host does, and answers the
+''' modal windows they open. When(...) queues an answer for the next window that matches; a timer on
+''' the UI thread hands each open window to the first waiting answer that takes it.
+''' </summary>
+Public Module Ui
+
+  Private ReadOnly Work As New BlockingCollection(Of Action)
+  Private ReadOnly Waiting As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
+  Private ReadOnly Answered As New HashSet(Of Form)
+  Private UiThread As Thread
+  Private Pump As Timer
+  Private Failure As Exception
+
+  ''' <summary>Runs act on the UI thread and waits; answers left unused at the end fail the test.</summary>
+  Public Sub Run(ByVal act As Action, Optional ByVal seconds As Integer = 120)
+    If UiThread Is Nothing Then
+      UiThread = New Thread(AddressOf Loop) With {.IsBackground = True}
+      UiThread.SetApartmentState(ApartmentState.STA)
+      UiThread.Start()
+    End If
+    Failure = Nothing
+    Dim done As New ManualResetEventSlim
+    Work.Add(Sub()
+               Try
+                 act()
+               Catch ex As Exception
+                 If Failure Is Nothing Then Failure = ex
+               Finally
+                 done.Set()
+               End Try
+             End Sub)
+    If Not done.Wait(seconds * 1000) Then Throw New TimeoutException("the UI call did not finish; open windows: " & OpenTitles())
+    Dim left As Integer
+    SyncLock Waiting
+      left = Waiting.Count
+      Waiting.Clear()
+    End SyncLock
+    If Failure IsNot Nothing Then Throw New Exception(Failure.Message, Failure)
+    Assert.True(left = 0, left & " expected window(s) never opened")
+  End Sub
+
+  ''' <summary>Queues an answer for the next open window of type T.</summary>
+  Public Sub [When](Of T As Form)(ByVal act As Action(Of T))
+    [When](Function(f) TypeOf f Is T, Sub(f) act(CType(f, T)))
+  End Sub
+
+  ''' <summary>Queues an answer for the next message box or other window with this caption; answer closes it.</summary>
+  Public Sub Answer(ByVal caption As String, ByVal answer As DialogResult, Optional ByVal seen As Action(Of Form) = Nothing)
+    [When](Function(f) f.Text = caption, Sub(f)
+                                           If seen IsNot Nothing Then seen(f)
+                                           f.DialogResult = answer
+                                         End Sub)
+  End Sub
+
+  Public Sub [When](ByVal match As Func(Of Form, Boolean), ByVal act As Action(Of Form))
+    SyncLock Waiting
+      Waiting.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(match, act))
+    End SyncLock
+  End Sub
+
+  Private Function OpenTitles() As String
+    Dim s As String = ""
+    For Each f As Form In Application.OpenForms
+      s &= "[" & f.GetType.Name & ": " & f.Text & "] "
+    Next
+    Return s
+  End Function
+
+  Private Sub Loop()
+    Pump = New Timer With {.Interval = 100}
+    AddHandler Pump.Tick, AddressOf Tick
+    Pump.Start()
+    For Each act As Action In Work.GetConsumingEnumerable
+      act()
+      Application.DoEvents()
+    Next
+  End Sub
+
+  Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+    Dim forms As New List(Of Form)
+    For Each f As Form In Application.OpenForms
+      If f.Visible AndAlso Not Answered.Contains(f) Then forms.Add(f)
+    Next
+    For Each f As Form In forms
+      Dim act As Action(Of Form) = Nothing
+      SyncLock Waiting
+        For i As Integer = 0 To Waiting.Count - 1
+          If Waiting(i).Key(f) Then
+            act = Waiting(i).Value
+            Waiting.RemoveAt(i)
+            Exit For
+          End If
+        Next
+      End SyncLock
+      If act IsNot Nothing Then
+        Answered.Add(f)
+        Try
+          act(f)
+        Catch ex As Exception
+          ' A failed answer closes every window so that the call under test returns.
+          If Failure Is Nothing Then Failure = ex
+          For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+            Application.OpenForms(i).DialogResult = DialogResult.Cancel
+          Next
+        End Try
+        Return
+      End If
+    Next
+  End Sub
+
+End Module

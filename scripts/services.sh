@@ -1,13 +1,13 @@
 # Sourced by start.sh and test.sh: starts the stand-ins that EltaLio Core talks to on this machine.
 # - stubs/SqlServer (SQL Server stand-in) on 127.0.0.1:${ELTALIO_SQL_PORT:-1433}, data in run/data
-# - the SMTP server (stubs/smtp) on 127.0.0.1:587 for the mail host the code names, mail kept in run/mail
+# - an SMTP server (Debian's aiosmtpd) on 127.0.0.1:587 for the mail host the code names; each message is a file in run/mail/new
 # - the CUPS PDF printer as the default printer (PDFs in /var/spool/cups-pdf/<user>)
 # - stubs/explorer on PATH, the stand-in for Windows' file browser
 ROOT=$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)
 RUN="$ROOT/run"
 export MONO_IOMAP=all
 export PATH="$ROOT/stubs/explorer:$PATH"
-mkdir -p "$RUN/data" "$RUN/mail" "$RUN/logs"
+mkdir -p "$RUN/data" "$RUN/mail/cur" "$RUN/mail/new" "$RUN/mail/tmp" "$RUN/logs"
 
 wait_port() { for i in $(seq 1 150); do (exec 3<>/dev/tcp/127.0.0.1/$1) 2>/dev/null && return 0; sleep 0.2; done; echo "nothing listens on port $1" >&2; return 1; }
 
@@ -20,7 +20,7 @@ start_services() {
       --data "$RUN/data" --scripts "$ROOT/database" > "$RUN/logs/sqlserver.log" 2>&1 &
   fi
   if ! (exec 3<>/dev/tcp/127.0.0.1/587) 2>/dev/null; then
-    nohup /usr/bin/python3 "$ROOT/stubs/smtp/smtpd.py" "$RUN/mail" > "$RUN/logs/smtp.log" 2>&1 &
+    nohup /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:587 -c aiosmtpd.handlers.Mailbox "$RUN/mail" > "$RUN/logs/smtp.log" 2>&1 &
   fi
   pgrep -x cupsd >/dev/null || /usr/sbin/cupsd
   wait_port ${ELTALIO_SQL_PORT:-1433} && wait_port 587

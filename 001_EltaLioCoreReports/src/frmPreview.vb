@@ -104,14 +104,18 @@ Partial Public Class frmPreview
                 Me.preview.Rows = 2
 
             Case "Page Setup"
-                ' Assigning the document again makes the preview redraw with the settings chosen
+                ' The document is assigned again and the preview redrawn with the settings chosen
                 ' in the dialog.
                 If Me.dlgPrint.ShowDialog(Me) = DialogResult.OK Then
                     Me.preview.Document = Me.dlgPrint.Document
+                    Me.preview.InvalidatePreview()
                 End If
 
             Case "Print"
-                ' Prints with the document's current settings and shows no print dialog.
+                ' Prints with the document's current settings and shows no print dialog. The preview
+                ' may have left its own print controller on the document (Mono does), so the
+                ' printer's is set first.
+                Me.preview.Document.PrintController = New System.Drawing.Printing.StandardPrintController
                 Me.preview.Document.Print()
 
             Case "Close"

@@ -395,7 +395,7 @@ Public Class VILine
 				End If
 				mLIAmount = .LineItem.LineAmount1
 				If .Parent.ProfitPct <> 0 Then
-					mCost = Decimal.Round(CType(List, Decimal) * (1 - .Parent.ProfitPct / 100), 2)
+					mCost = Decimal.Round(CDec(CType(List, Decimal) * (1 - .Parent.ProfitPct / 100)), 2)
 				Else
 					mCost = 0
 				End If
@@ -409,7 +409,7 @@ Public Class VILine
 				mList = .POLine.GetEach
 				mLIAmount = .POLine.GetAmount
 				If .Parent.ProfitPct <> 0 Then
-					mCost = Decimal.Round(CType(List, Decimal) * (1 - .Parent.ProfitPct / 100), 2)
+					mCost = Decimal.Round(CDec(CType(List, Decimal) * (1 - .Parent.ProfitPct / 100)), 2)
 				Else
 					mCost = 0
 				End If

@@ -55,7 +55,7 @@ Partial Public Class AutoFocus_Setup
         swapPanel(CShort(lblSetup_PO.Tag))
     End Sub
 
-    Private Sub lblSetup_Scheduling_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lblSetup_Scheduling_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblSetup_Scheduling.Click
         swapPanel(CShort(lblSetup_Scheduling.Tag))
     End Sub
 
@@ -63,7 +63,7 @@ Partial Public Class AutoFocus_Setup
         swapPanel(CShort(lblSetup_Security.Tag))
     End Sub
 
-    Private Sub lblSetup_Settings_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lblSetup_Settings_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblSetup_Settings.Click
         swapPanel(CShort(lblSetup_Settings.Tag))
     End Sub
 

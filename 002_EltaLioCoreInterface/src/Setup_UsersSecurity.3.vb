@@ -75,7 +75,7 @@ Partial Public Class Setup_UsersSecurity
     ''' Returns the first direct child whose name matches, ignoring case and surrounding spaces.
     ''' With no match, or if the search throws, it returns Nothing.
     ''' </summary>
-    Private Function getControlFromName(ByRef _control As Control, ByVal _controlName As String) As Control
+    Private Function getControlFromName(ByVal _control As Control, ByVal _controlName As String) As Control
         Try : For Each childControl As Control In _control.Controls
                 If childControl.Name.ToUpper.Trim = _controlName.ToUpper.Trim Then
                     Return childControl

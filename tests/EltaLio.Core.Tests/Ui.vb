@@ -12,13 +12,13 @@ Public Module Ui
   Private ReadOnly Waiting As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
   Private ReadOnly Answered As New HashSet(Of Form)
   Private UiThread As Thread
-  Private Pump As Timer
+  Private Pump As System.Windows.Forms.Timer
   Private Failure As Exception
 
   ''' <summary>Runs act on the UI thread and waits; answers left unused at the end fail the test.</summary>
   Public Sub Run(ByVal act As Action, Optional ByVal seconds As Integer = 120)
     If UiThread Is Nothing Then
-      UiThread = New Thread(AddressOf Loop) With {.IsBackground = True}
+      UiThread = New Thread(AddressOf RunLoop) With {.IsBackground = True}
       UiThread.SetApartmentState(ApartmentState.STA)
       UiThread.Start()
     End If
@@ -70,8 +70,8 @@ Public Module Ui
     Return s
   End Function
 
-  Private Sub Loop()
-    Pump = New Timer With {.Interval = 100}
+  Private Sub RunLoop()
+    Pump = New System.Windows.Forms.Timer With {.Interval = 100}
     AddHandler Pump.Tick, AddressOf Tick
     Pump.Start()
     For Each act As Action In Work.GetConsumingEnumerable

@@ -1,0 +1,58 @@
+Imports System.Data.SqlClient
+Imports System.Threading
+
+Public Class DatabaseTests
+
+  <Fact>
+  Public Sub LoginSetsRolesFromUserPrivsAndRefusesAWrongPassword()
+    Db.Host("admin", "admin")
+    Ui.Run(Sub() Assert.True(Thread.CurrentPrincipal.IsInRole("Admin")))
+    Dim h As IEltaLio = New VBExtender
+    Assert.Throws(Of SqlException)(Sub() h.Login("admin", "wrong", Db.Database, Db.Server))
+  End Sub
+
+  <Fact>
+  Public Sub AddAuditNoteStoresTheNote()
+    Dim h As IEltaLio = Db.Host()
+    Dim note As String = "audit " & Guid.NewGuid.ToString
+    Ui.Run(Sub() h.AddAuditNote(note))
+    Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM EditNotes WHERE EditDescription = @p0", note)))
+  End Sub
+
+  <Fact>
+  Public Sub GetWorkorderLoadsEveryPart()
+    Db.Host()
+    Ui.Run(Sub()
+             Dim wo As Workorder = Workorder.GetWorkorder(2)
+             Assert.Equal(2, wo.WOID)
+             Assert.NotNull(wo.Vehicle)
+             Assert.NotEqual(0, wo.Lineitems.Count)
+             Assert.Equal(5, wo.PurchaseOrders(0).ID)
+             Assert.NotEqual(0, wo.PurchaseOrders(0).Lines.Count)
+             Assert.Equal(3, wo.VendorInvoices(0).ID)
+             Assert.NotEqual(0, wo.ReturnLines.Count)
+             Assert.NotEqual(0, wo.OtherCosts.Count)
+           End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub WorkorderSavesAnEditedLineAndARemovedLine()
+    Db.Host()
+    Ui.Run(Sub()
+             Dim wo As Workorder = Workorder.GetWorkorder(1)
+             Assert.True(wo.Lineitems.Count >= 2)
+             Dim kept As Integer = wo.Lineitems(0).ID
+             Dim gone As Integer = wo.Lineitems(1).ID
+             wo.Lineitems(0).Description = "Edited by test"
+             wo.Lineitems.Remove(wo.Lineitems(1))
+             wo.Save()
+             wo = Workorder.GetWorkorder(1)
+             Assert.Equal("Edited by test", wo.Lineitems(0).Description)
+             Assert.Equal(kept, wo.Lineitems(0).ID)
+             For Each li As Lineitem In wo.Lineitems
+               Assert.NotEqual(gone, li.ID)
+             Next
+           End Sub)
+  End Sub
+
+End Class

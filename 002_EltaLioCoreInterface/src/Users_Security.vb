@@ -222,7 +222,7 @@ Public Class Users_Security
         Dim sqlReader As SqlDataReader
 
 
-        SQLConnection = New SqlConnection("Persist Security Info = True; Data Source = " & _serverName & "; Initial Catalog = " & _databaseName & "; User ID = " & _userName & "; Password = " & _databasePassword & ";")
+        SQLConnection = New SqlConnection("Persist Security Info = True; Data Source = " & _serverName & "; Initial Catalog = " & _databaseName & "; User ID = " & _serverUserName & "; Password = " & _databasePassword & ";")
 
         sqlSelect = "SELECT * FROM UserPrivs WHERE UserID = @UserID ORDER BY Privelege"
         SQLCommand = New SqlCommand(sqlSelect, SQLConnection)

@@ -574,6 +574,18 @@ Namespace Janus.Windows.GridEX
             OnMouseUp(New MouseEventArgs(e.Button, e.Clicks, e.X + mGrid.Left, e.Y + mGrid.Top, e.Delta))
         End Sub
 
+        Private Sub mGrid_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles mGrid.EditingControlShowing
+            RemoveHandler e.Control.KeyDown, AddressOf EditorKeyDown
+            AddHandler e.Control.KeyDown, AddressOf EditorKeyDown
+        End Sub
+
+        ''' <summary>Enter ends a cell edit, writing the value.</summary>
+        Private Sub EditorKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+            If e.KeyCode <> Keys.Enter Then Return
+            e.Handled = True
+            mGrid.EndEdit()
+        End Sub
+
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
             MyBase.OnGotFocus(e)
             mGrid.Focus()

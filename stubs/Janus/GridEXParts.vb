@@ -370,6 +370,7 @@ Namespace Janus.Windows.GridEX
                 .mVisible = T1("Visible") <> "False", .Selectable = T1("Selectable") <> "False", .FormatString = T1("FormatString"),
                 .EditType = T1("EditType"), .CellToolTipText = T1("CellToolTipText"), .mToolTip = T1("HeaderToolTip"),
                 .Width = If(IsNumeric(T1("Width")), CInt(T1("Width")), 80), .Position = If(IsNumeric(T1("Position")), CInt(T1("Position")), t.Columns.Count)}
+            c.ValueList.Column = c
             If T1("TextAlignment") = "Far" Then c.mAlign = TextAlignment.Far
             If T1("TextAlignment") = "Center" Then c.mAlign = TextAlignment.Center
             Return c
@@ -379,12 +380,14 @@ Namespace Janus.Windows.GridEX
     ''' <summary>Maps cell values to the names shown for them.</summary>
     Public Class GridEXValueListItemCollection
         Friend Names As New Dictionary(Of String, String)
+        Friend Column As GridEXColumn
         Public Sub PopulateValueList(ByVal list As IList, ByVal valueMember As String, ByVal displayMember As String)
             Names.Clear()
             For Each o As Object In list
                 Dim v As Object = GridEXTable.GetMember(o, valueMember)
                 If v IsNot Nothing Then Names(v.ToString) = CStr(GridEXTable.GetMember(o, displayMember))
             Next
+            If Column IsNot Nothing Then Column.Table.Changed(True)
         End Sub
     End Class
 

@@ -335,9 +335,9 @@ Public Class Engine
         Next
         rows.Add(a)
       End While
-      Dim cols As New List(Of Col)
+      Dim cols As New List(Of Col), items As List(Of List(Of Tok)) = SelectItems(t)
       For k As Integer = 0 To r.FieldCount - 1
-        Dim c As Col = If(Col.FromDecl(r.GetDataTypeName(k)), Col.FromValues(rows, k))
+        Dim c As Col = If(Col.FromDecl(r.GetDataTypeName(k)), If(ItemType(If(items.Count = r.FieldCount, items(k), Nothing), ctx), Col.FromValues(rows, k)))
         Dim n As String = r.GetName(k)
         ' An expression without alias is an unnamed column, as in SQL Server.
         c.Name = If(Ident.IsMatch(n) OrElse cm.CommandText.Contains("AS [" & n & "]") OrElse cm.CommandText.Contains("AS '" & n & "'"), n, "")
@@ -347,6 +347,36 @@ Public Class Engine
       DoneStmt(ctx, rows.Count, &HC1)
     End Using
   End Sub
+
+  ''' <summary>The items of the outer select list of t (none for other statements).</summary>
+  Private Shared Function SelectItems(ByVal t As List(Of Tok)) As List(Of List(Of Tok))
+    If Not t(0).IsW("SELECT") Then Return New List(Of List(Of Tok))
+    Dim a As Integer = 1, e As Integer, depth As Integer = 0
+    If t.Count > a AndAlso t(a).IsW("DISTINCT", "ALL") Then a += 1
+    If t.Count > a + 1 AndAlso t(a).IsW("TOP") Then a += If(t(a + 1).Text = "(", 4, 2)
+    For e = a To t.Count - 1
+      If t(e).Text = "(" Then depth += 1
+      If t(e).Text = ")" Then depth -= 1
+      If depth = 0 AndAlso t(e).IsW("FROM", "WHERE", "GROUP", "ORDER", "UNION", "INTO", "HAVING") Then Exit For
+    Next
+    Return Translate.SplitTop(t, a, e)
+  End Function
+
+  ''' <summary>Type of a select item that SQLite cannot type: a bare @variable, or CAST(x AS type).</summary>
+  Private Shared Function ItemType(ByVal it As List(Of Tok), ByVal ctx As Ctx) As Col
+    If it Is Nothing OrElse it.Count = 0 Then Return Nothing
+    If it.Count > 2 AndAlso it(0).IsIdent AndAlso it(1).Text = "=" Then it = it.GetRange(2, it.Count - 2)
+    If it.Count > 2 AndAlso it(it.Count - 2).IsW("AS") Then it = it.GetRange(0, it.Count - 2)
+    If it.Count = 1 AndAlso it(0).Kind = "V"c AndAlso ctx.Vars.ContainsKey(it(0).Text) Then
+      Dim v As Col = ctx.Vars(it(0).Text).T
+      Return New Col With {.T = v.T, .P = v.P, .S = v.S}
+    End If
+    If it.Count > 4 AndAlso it(0).IsW("CAST") AndAlso it(1).Text = "(" AndAlso Translate.CloseOf(it, 1) = it.Count - 1 Then
+      Dim k As Integer = it.FindLastIndex(Function(z) z.IsW("AS"))
+      If k > 1 Then Return Col.FromDecl(Translate.Join(it, k + 1, it.Count - 1))
+    End If
+    Return Nothing
+  End Function
 
   ''' <summary>SELECT [TOP n] @a = expr, @b = expr [FROM ...]: the last row sets the variables.</summary>
   Private Sub SelectAssign(ByVal t As List(Of Tok), ByVal a As Integer, ByVal ctx As Ctx)

@@ -8,7 +8,7 @@ Public Class DatabaseTests
     Db.Host("admin", "admin")
     Ui.Run(Sub() Assert.True(Thread.CurrentPrincipal.IsInRole("Admin")))
     Dim h As IEltaLio = New VBExtender
-    Assert.Throws(Of SqlException)(Sub() h.Login("admin", "wrong", Db.Database, Db.Server))
+    Assert.Throws(Of SqlException)(Sub() h.Login("admin", "wrong", "EltaLio", Db.Server))
   End Sub
 
   <Fact>

@@ -7,10 +7,14 @@ Imports System.Data.SqlClient
 Public Module Db
 
   Public ReadOnly Server As String = If(Environment.GetEnvironmentVariable("ELTALIO_SERVER"), "127.0.0.1")
-  Public Const Database As String = "EltaLio"
+  Public Database As String = "EltaLio"
 
-  ''' <summary>Signs in through VBExtender on the UI thread, as the host does, and returns it.</summary>
+  ''' <summary>
+  ''' Signs in through VBExtender on the UI thread, as the host does, and returns it. Each sign-in
+  ''' opens a new catalog, which the stand-in makes from database/, so every test starts on the sample data.
+  ''' </summary>
   Public Function Host(Optional ByVal user As String = "admin", Optional ByVal password As String = "admin") As IEltaLio
+    Database = "T" & Guid.NewGuid.ToString("N").Substring(0, 12)
     Dim h As IEltaLio = New VBExtender
     Ui.Run(Sub() h.Login(user, password, Database, Server))
     Return h

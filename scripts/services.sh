@@ -6,6 +6,8 @@
 ROOT=$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)
 RUN="$ROOT/run"
 export MONO_IOMAP=all
+# libgdiplus with cairo text (scripts/install.sh builds it), for reports laid out in inches
+export MONO_CONFIG=/opt/eltalio-gdiplus/mono.config
 export PATH="$ROOT/stubs/explorer:$PATH"
 mkdir -p "$RUN/data" "$RUN/mail/cur" "$RUN/mail/new" "$RUN/mail/tmp" "$RUN/logs"
 

@@ -808,7 +808,6 @@ Partial Public Class PartsManagement
         'PartsManagement
         '
         Me.formProvider.SetBusinessObject(Me, Nothing)
-        Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(1000, 532)
         Me.Controls.Add(Me.lblCustInfo)
         Me.Controls.Add(Me.lblInUse)

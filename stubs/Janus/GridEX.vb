@@ -513,12 +513,6 @@ Namespace Janus.Windows.GridEX
             e.Cancel = c Is Nothing OrElse Not c.Selectable OrElse pd Is Nothing OrElse pd.IsReadOnly OrElse Not Allowed(r.Table.AllowEdit, AllowEdit, True)
         End Sub
 
-        Private Sub mGrid_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mGrid.CurrentCellDirtyStateChanged
-            If mFilling > 0 OrElse Not mGrid.IsCurrentCellDirty Then Return
-            Dim r As GridEXRow = Nothing
-            RaiseEvent CellValueChanged(Me, New ColumnActionEventArgs(Target(mGrid.CurrentCell.RowIndex, mGrid.CurrentCell.ColumnIndex, r)))
-        End Sub
-
         ''' <summary>Writes an edited cell to the object (text converted to the property's type), then raises CellUpdated.</summary>
         Private Sub mGrid_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles mGrid.CellValueChanged
             If mFilling > 0 Then Return
@@ -577,6 +571,14 @@ Namespace Janus.Windows.GridEX
         Private Sub mGrid_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles mGrid.EditingControlShowing
             RemoveHandler e.Control.KeyDown, AddressOf EditorKeyDown
             AddHandler e.Control.KeyDown, AddressOf EditorKeyDown
+            RemoveHandler e.Control.TextChanged, AddressOf EditorTextChanged
+            AddHandler e.Control.TextChanged, AddressOf EditorTextChanged
+        End Sub
+
+        Private Sub EditorTextChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If mFilling > 0 OrElse Not mGrid.IsCurrentCellInEditMode Then Return
+            Dim r As GridEXRow = Nothing
+            RaiseEvent CellValueChanged(Me, New ColumnActionEventArgs(Target(mGrid.CurrentCell.RowIndex, mGrid.CurrentCell.ColumnIndex, r)))
         End Sub
 
         ''' <summary>Enter ends a cell edit, writing the value.</summary>

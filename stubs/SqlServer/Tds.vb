@@ -40,12 +40,6 @@ Public Class Col
         If CLng(v) > Integer.MaxValue OrElse CLng(v) < Integer.MinValue Then c.T = "bigint"
       ElseIf TypeOf v Is Double OrElse TypeOf v Is Single Then
         Return New Col With {.T = "float"}
-      ElseIf TypeOf v Is Decimal Then
-        Return New Col With {.T = "decimal", .P = 38, .S = 4}
-      ElseIf TypeOf v Is Boolean Then
-        Return New Col With {.T = "bit"}
-      ElseIf TypeOf v Is DateTime Then
-        Return New Col With {.T = "datetime"}
       Else
         c.T = If(CStr(v).Length > 4000 OrElse c.T = "ntext", "ntext", "nvarchar")
       End If

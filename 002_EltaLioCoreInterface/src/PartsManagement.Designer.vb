@@ -196,7 +196,6 @@ Partial Public Class PartsManagement
         Me.grpView.Name = "grpView"
         Me.grpView.Size = New System.Drawing.Size(540, 44)
         Me.grpView.TabIndex = 2
-        Me.grpView.TabStop = False
         Me.grpView.Text = "View"
         '
         'optViewWOs
@@ -206,7 +205,6 @@ Partial Public Class PartsManagement
         Me.optViewWOs.Name = "optViewWOs"
         Me.optViewWOs.Size = New System.Drawing.Size(90, 20)
         Me.optViewWOs.TabIndex = 0
-        Me.optViewWOs.TabStop = True
         Me.optViewWOs.Text = "Line Items"
         '
         'optViewPOs
@@ -252,7 +250,6 @@ Partial Public Class PartsManagement
         Me.grpShow.Name = "grpShow"
         Me.grpShow.Size = New System.Drawing.Size(436, 44)
         Me.grpShow.TabIndex = 3
-        Me.grpShow.TabStop = False
         Me.grpShow.Text = "Show"
         '
         'optShowAll
@@ -262,7 +259,6 @@ Partial Public Class PartsManagement
         Me.optShowAll.Name = "optShowAll"
         Me.optShowAll.Size = New System.Drawing.Size(48, 20)
         Me.optShowAll.TabIndex = 0
-        Me.optShowAll.TabStop = True
         Me.optShowAll.Text = "All"
         '
         'optShowOrdered
@@ -306,7 +302,6 @@ Partial Public Class PartsManagement
         Me.grpPartTypes.Name = "grpPartTypes"
         Me.grpPartTypes.Size = New System.Drawing.Size(436, 44)
         Me.grpPartTypes.TabIndex = 4
-        Me.grpPartTypes.TabStop = False
         Me.grpPartTypes.Text = "Part Types"
         Me.grpPartTypes.Visible = False
         '
@@ -632,7 +627,6 @@ Partial Public Class PartsManagement
         Me.grpStatus.Name = "grpStatus"
         Me.grpStatus.Size = New System.Drawing.Size(700, 48)
         Me.grpStatus.TabIndex = 7
-        Me.grpStatus.TabStop = False
         Me.grpStatus.Text = "Workorder"
         '
         'lblStatus

@@ -317,7 +317,7 @@ Partial Public Class PartsManagement
                             End If
 
                             ' Backordered lines can be neither returned nor backordered again.
-                            If GridEXRow.GetRow.Cells("GetStatus").Text = "Backordered" Then
+                            If GridEXRow.GetRow.Cells("GetStatus").Text = "Back Ordered" Then
                                 canReturnParts = False
                                 canBackorderParts = False
                             End If
@@ -583,9 +583,9 @@ Partial Public Class PartsManagement
             Case "RemoveParts"
 
                 Dim x As Integer
-                For x = 0 To gridLines.SelectedItems.Count - 1
-                    Dim po As PurchaseOrder = gridLines.SelectedItems(0).GetRow.Parent.DataRow
-                    po.Lines.Remove(gridLines.SelectedItems(0).GetRow.DataRow)
+                For x = gridLines.SelectedItems.Count - 1 To 0 Step -1
+                    Dim po As PurchaseOrder = gridLines.SelectedItems(x).GetRow.Parent.DataRow
+                    po.Lines.Remove(gridLines.SelectedItems(x).GetRow.DataRow)
                 Next
                 RefreshValues()
 
@@ -625,8 +625,8 @@ Partial Public Class PartsManagement
 
             Case "DeletePOs"
                 Dim x As Integer
-                For x = 0 To gridLines.SelectedItems.Count - 1
-                    Dim po As PurchaseOrder = gridLines.SelectedItems(0).GetRow.DataRow
+                For x = gridLines.SelectedItems.Count - 1 To 0 Step -1
+                    Dim po As PurchaseOrder = gridLines.SelectedItems(x).GetRow.DataRow
                     mWorkorder.PurchaseOrders.Remove(po)
                 Next
                 RefreshValues()

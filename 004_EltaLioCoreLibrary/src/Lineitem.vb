@@ -28,7 +28,7 @@ Public Class Lineitem
         If Parent IsNot Nothing AndAlso Parent.Lineitems IsNot Nothing Then
 
             For i As Integer = 0 To Parent.Lineitems.Count - 1
-                If Parent.Lineitems(i).LineNumber = LineNumber Then
+                If Parent.Lineitems(i) IsNot Me AndAlso Parent.Lineitems(i).LineNumber = LineNumber Then
                     Return False
                 End If
             Next

@@ -130,6 +130,7 @@ Namespace Janus.Windows.GridEX
                 If value Is Nothing Then value = mDesign
             End If
             mLayout = value
+            If mInit Then Return
             If value IsNot Nothing Then value.Grid = Me
             Rebuild(True)
         End Sub
@@ -152,6 +153,7 @@ Namespace Janus.Windows.GridEX
 
         Public ReadOnly Property RootTable As GridEXTable
             Get
+                If mLayout Is Nothing AndAlso (mDesign IsNot Nothing OrElse Layouts.Count > 0) Then SetLayout(Nothing)
                 Return If(mLayout Is Nothing, Nothing, mLayout.Root)
             End Get
         End Property
@@ -251,7 +253,7 @@ Namespace Janus.Windows.GridEX
                 Next
                 mLists.Clear()
                 Dim rows As New List(Of GridEXRow)
-                If RootTable IsNot Nothing AndAlso TypeOf mSource Is IList Then AddRows(rows, RootTable, CType(mSource, IList), Nothing, 0)
+                If RootTable IsNot Nothing AndAlso TypeOf mSource Is IList Then AddRows(rows, RootTable, CType(mSource, IList), Nothing)
                 SetupColumns()
                 mGrid.Rows.Clear()
                 Dim first As Integer = -1
@@ -312,7 +314,7 @@ Namespace Janus.Windows.GridEX
             Next
         End Sub
 
-        Private Sub AddRows(ByVal rows As List(Of GridEXRow), ByVal t As GridEXTable, ByVal list As IList, ByVal parent As GridEXRow, ByVal level As Integer)
+        Private Sub AddRows(ByVal rows As List(Of GridEXRow), ByVal t As GridEXTable, ByVal list As IList, ByVal parent As GridEXRow)
             Listen(list, True)
             Dim mine As New List(Of GridEXRow)
             For Each o As Object In list
@@ -334,7 +336,7 @@ Namespace Janus.Windows.GridEX
                     Dim cl As IList = TryCast(GridEXTable.GetMember(r.DataRow, ct.DataMember), IList)
                     If cl IsNot Nothing AndAlso cl.Count > 0 Then
                         rows.Add(New GridEXRow(ct, Nothing, r, cl) With {.IsHeader = True})
-                        AddRows(rows, ct, cl, r, level + 1)
+                        AddRows(rows, ct, cl, r)
                     ElseIf cl IsNot Nothing Then
                         Listen(cl, True)
                     End If

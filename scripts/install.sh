@@ -22,6 +22,9 @@ if [ ! -f $GDIP/lib/libgdiplus.so.0 ]; then
   apt-get $apt_src update -qq
   (cd $src && apt-get $apt_src source -qq libgdiplus >/dev/null 2>&1)
   cd $src/libgdiplus-*/
+  # Its DrawString converts the layout rectangle to device units twice for the clip, so text drawn into
+  # a rectangle in inches is clipped away; clip with the rectangle as given.
+  sed -i 's/gdip_cairo_rectangle (graphics, rc->X, rc->Y, rc->Width, rc->Height, TRUE)/gdip_cairo_rectangle (graphics, rc_org->X, rc_org->Y, rc_org->Width, rc_org->Height, TRUE)/' src/text-cairo.c
   ./configure -q --prefix=$GDIP >/dev/null
   sed -i 's/-Werror[^ ]*//g' src/Makefile
   make -s -j"$(nproc)" -C src >/dev/null 2>&1 && make -s -C src install >/dev/null
@@ -35,3 +38,5 @@ for i in $(seq 1 50); do lpstat -r >/dev/null 2>&1 && break; sleep 0.2; done
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
 lpadmin -d PDF
 lpoptions -p PDF -o media=Letter >/dev/null
+# Mono takes the paper from the PPD's default page size.
+lpadmin -p PDF -o PageSize=Letter

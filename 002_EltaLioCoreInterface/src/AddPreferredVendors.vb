@@ -55,7 +55,7 @@ Public Class AddPreferredVendors
         Dim myConn As New DataAccess.Connection(False)
         Dim TreeNodeString As String = Nothing
         Try
-            Dim CurrentNode As TreeNode = trvListVendors.SelectedNode
+            Dim CurrentNode As TreeNode = e.Node
             For Each tvn In CurrentNode.Nodes
                 ' Doubling quotes keeps O'NEIL inside the SQL literal as 'O''NEIL'.
                 TreeNodeString &= "'" & tvn.Text.Replace("'", "''") & "', "

@@ -26,7 +26,7 @@ Public Class EditPreferredVendor
 	Private Sub BindForm()
 		mPrefVend = PreferredVendors.GetCollection
 
-		' Apply is enabled only while the collection reports unsaved changes.
+		' This binding reads the current row's IsDirty; RecordsDeleted and Apply set Apply from the collection's.
 		BindField(btnApply, "Enabled", mPrefVend, "IsDirty")
 		Me.gridVendors.DataSource = mPrefVend
 	End Sub
@@ -60,6 +60,11 @@ Public Class EditPreferredVendor
 
 	Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApply.Click
 		Me.mPrefVend.Save()
+		btnApply.Enabled = mPrefVend.IsDirty
+	End Sub
+
+	Private Sub gridVendors_RecordsDeleted(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridVendors.RecordsDeleted
+		btnApply.Enabled = mPrefVend.IsDirty
 	End Sub
 
 	Private Sub cmdCleanPreferredVendorList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCleanPreferredVendorList.Click

@@ -16,7 +16,7 @@ Public Module Ui
   Private Failure As Exception
 
   ''' <summary>Runs act on the UI thread and waits; answers left unused at the end fail the test.</summary>
-  Public Sub Run(ByVal act As Action, Optional ByVal seconds As Integer = 120)
+  Public Sub Run(ByVal act As Action, Optional ByVal seconds As Integer = 60)
     If UiThread Is Nothing Then
       UiThread = New Thread(AddressOf RunLoop) With {.IsBackground = True}
       UiThread.SetApartmentState(ApartmentState.STA)
@@ -33,7 +33,18 @@ Public Module Ui
                  done.Set()
                End Try
              End Sub)
-    If Not done.Wait(seconds * 1000) Then Throw New TimeoutException("the UI call did not finish; open windows: " & OpenTitles())
+    If Not done.Wait(seconds * 1000) Then
+      ' Closes what is left open so that the next test finds the UI thread free.
+      Dim titles As String = OpenTitles()
+      For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+        f.BeginInvoke(New Action(Sub()
+                                   f.DialogResult = DialogResult.Cancel
+                                   f.Close()
+                                 End Sub))
+      Next
+      done.Wait(10000)
+      Throw New TimeoutException("the UI call did not finish; open windows: " & titles)
+    End If
     Dim left As Integer
     SyncLock Waiting
       left = Waiting.Count

@@ -1,0 +1,164 @@
+Imports System.Reflection
+Imports System.Linq
+Imports System.Drawing.Printing
+Imports Janus.Windows.GridEX
+Imports EltaLio.Core.Reports
+
+''' <summary>
+''' Issue 16: technician assignments (IEltaLio.ShowAssignments) and their reports, on the sample data:
+''' WO 1001 (entry 1) has Body Labor for Tom Baker (7); WO 1002 (entry 2) Body Labor for Tom and Refinish
+''' Labor for Lisa Nguyen (8).
+''' </summary>
+Public Class AssignmentTests
+
+  Private Shared Function View(ByVal f As EditAssignments) As DataGridView
+    Return CType(f.gridAssignments.Controls(0), DataGridView)
+  End Function
+
+  Private Shared Function Shown(ByVal f As EditAssignments) As List(Of Assignment)
+    Dim l As New List(Of Assignment)
+    For Each r As DataGridViewRow In View(f).Rows
+      l.Add(CType(CType(r.Tag, GridEXRow).DataRow, Assignment))
+    Next
+    Return l
+  End Function
+
+  ''' <summary>Selects the grid rows of these tasks, as clicks and Ctrl+clicks do.</summary>
+  Private Shared Sub Pick(ByVal f As EditAssignments, ByVal ParamArray tasks() As String)
+    View(f).ClearSelection()
+    For Each r As DataGridViewRow In View(f).Rows
+      If Array.IndexOf(tasks, CType(CType(r.Tag, GridEXRow).DataRow, Assignment).Description) >= 0 Then r.Selected = True
+    Next
+  End Sub
+
+  ''' <summary>Types text into a cell of the row of this task through the cell editor, as a user does.</summary>
+  Private Shared Sub Type(ByVal f As EditAssignments, ByVal task As String, ByVal col As Integer, ByVal text As String)
+    Dim g As DataGridView = View(f)
+    For Each r As DataGridViewRow In g.Rows
+      If CType(CType(r.Tag, GridEXRow).DataRow, Assignment).Description = task Then g.CurrentCell = r.Cells(col)
+    Next
+    Assert.True(g.BeginEdit(False))
+    g.EditingControl.Text = text
+    g.EndEdit()
+  End Sub
+
+  ''' <summary>Picks the employee and the tasks in the lists and the date on the calendar.</summary>
+  Private Shared Sub Choose(ByVal f As EditAssignments, ByVal employee As String, ByVal day As Date, ByVal ParamArray tasks() As String)
+    f.lbEmployees.SelectedValue = employee
+    f.lbAssignments.ClearSelected()
+    For Each t As String In tasks
+      f.lbAssignments.SetSelected(f.lbAssignments.FindStringExact(t), True)
+    Next
+    f.calDate.SetDate(day)
+  End Sub
+
+  Private Shared Function Col(ByVal what As String, ByVal task As String, Optional ByVal woid As Integer = 1) As Object
+    Return Db.Scalar("SELECT " & what & " FROM Assignments WHERE WOID = @p0 AND Description = @p1", woid, task)
+  End Function
+
+  <Fact>
+  Public Sub AssignDateEditDeleteFilterAndSave()
+    Dim h As IEltaLio = Db.Host()
+    Ui.When(Of EditAssignments)(Sub(f)
+                                  Assert.Equal("Assignments: 1001 - Smith, John", f.Text)
+                                  Assert.Equal("{New Assignment} Body Labor Refinish Labor Mechanical Labor", String.Join(" ", From o As Collections.DictionaryEntry In f.lbAssignments.Items Select o.Key))
+                                  Choose(f, "8", #6/3/2024#, "Refinish Labor", "{New Assignment}")
+                                  f.btnAssign.PerformClick()
+                                  Assert.Equal("Body Labor Refinish Labor {Assignment}", String.Join(" ", Shown(f)))
+                                  Assert.True(f.btnApply.Enabled)
+                                  Assert.Equal(#6/3/2024#, CDate(Shown(f)(1).Assigned))
+                                  ' Start and Due fill only the empty dates of the selected rows, Complete the one selected.
+                                  Pick(f, "Body Labor", "Refinish Labor")
+                                  f.calDate.SetDate(#6/4/2024#)
+                                  f.btnStart.PerformClick()
+                                  f.btnDue.PerformClick()
+                                  Pick(f, "Refinish Labor")
+                                  f.btnComplete.PerformClick()
+                                  Assert.Equal("Body Labor 6/4/2024 5/8/2024 |Refinish Labor 6/4/2024 6/4/2024 6/4/2024|{Assignment}   ",
+                                               String.Join("|", From a In Shown(f) Select a.Description & " " & Dt(a.Started) & " " & Dt(a.Due) & " " & Dt(a.Completed)))
+                                  Type(f, "{Assignment}", 0, "Frame Pull")
+                                  Type(f, "Frame Pull", 4, "2024-06-20")
+                                  Type(f, "Frame Pull", 6, "Bring the rack")
+                                  Pick(f, "Body Labor")
+                                  GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(View(f), {New KeyEventArgs(Keys.Delete)})
+                                  Assert.Equal("Frame Pull Refinish Labor", String.Join(" ", Shown(f)))
+                                  f.optNotCompleted.Checked = True
+                                  Assert.Equal("Frame Pull", String.Join(" ", Shown(f)))
+                                  f.optNotStarted.Checked = True
+                                  Assert.Equal("Frame Pull", String.Join(" ", Shown(f)))
+                                  f.lbEmployees.SelectedValue = "7"
+                                  f.optEmployee.Checked = True
+                                  Assert.Equal(0, Shown(f).Count)
+                                  f.lbEmployees.SelectedValue = "8"
+                                  Assert.Equal(2, Shown(f).Count)
+                                  f.optAll.Checked = True
+                                  f.btnApply.PerformClick()
+                                  Assert.False(f.btnApply.Enabled)
+                                  Assert.Equal("Bring the rack", Col("Notes", "Frame Pull"))
+                                  Type(f, "Refinish Labor", 6, "Second coat")
+                                  f.btnOkay.PerformClick()
+                                End Sub)
+    Ui.Run(Sub() h.ShowAssignments(1))
+    Assert.Null(Col("AssignmentID", "Body Labor"))
+    Assert.Equal(8, Col("EmployeeID", "Frame Pull"))
+    Assert.Equal(#6/20/2024#, Col("Due", "Frame Pull"))
+    Assert.Equal(#6/4/2024#, Col("Completed", "Refinish Labor"))
+    Assert.Equal("Second coat", Col("Notes", "Refinish Labor"))
+    ' Cancel closes without saving.
+    Ui.When(Of EditAssignments)(Sub(f)
+                                  Choose(f, "7", #6/5/2024#, "Mechanical Labor")
+                                  f.btnAssign.PerformClick()
+                                  Type(f, "Frame Pull", 6, "")
+                                  f.btnCancel.PerformClick()
+                                End Sub)
+    Ui.Run(Sub() h.ShowAssignments(1))
+    Assert.Equal(2, CInt(Db.Scalar("SELECT COUNT(*) FROM Assignments WHERE WOID = 1")))
+    Assert.Equal("Bring the rack", Col("Notes", "Frame Pull"))
+  End Sub
+
+  Private Shared Function Dt(ByVal s As String) As String
+    Return If(s = "", "", CDate(s).ToString("M/d/yyyy"))
+  End Function
+
+  ''' <summary>Each report button previews its report; the detail lines drawn show which assignments it took.</summary>
+  <Fact>
+  Public Sub TheThreeReportsPreview()
+    Dim h As IEltaLio = Db.Host()
+    Db.Scalar("UPDATE Assignments SET Completed = '2024-05-08' WHERE WOID = 1")
+    Dim got As New List(Of String)
+    Ui.When(Of EditAssignments)(Sub(f)
+                                  f.lbEmployees.SelectedValue = "7"
+                                  For Each b As Button In {f.btnPrintMaster, f.btnPrintEmployee, f.btnPrintEmplMaster}
+                                    Ui.When(Of frmPreview)(Sub(p)
+                                                             Dim doc As ReportBase = CType(p.Document, ReportBase), rows As Integer
+                                                             AddHandler doc.DetailLine, Sub(s, e, a) If e.HasMoreRecords Then rows += 1
+                                                             Dim pc As New PreviewPrintController
+                                                             doc.PrintController = pc
+                                                             doc.Print()
+                                                             got.Add(doc.GetType.Name & " " & doc.DocumentName & " " & pc.GetPreviewPageInfo.Length & " " & rows)
+                                                             p.Close()
+                                                           End Sub)
+                                    b.PerformClick()
+                                  Next
+                                  f.btnCancel.PerformClick()
+                                End Sub)
+    Ui.Run(Sub() h.ShowAssignments(2))
+    Assert.Equal({"Assignments Workorder Assignments 1 2", "AssignmentsForTech Workorder Assignments 1 1",
+                  "AssignmentForTechAll Workorder Assignments 1 1"}, got)
+  End Sub
+
+  <Fact>
+  Public Sub AssignWithNoTaskSelectedAddsNothing()
+    Dim h As IEltaLio = Db.Host()
+    Ui.When(Of EditAssignments)(Sub(f)
+                                  Choose(f, "8", #6/3/2024#)
+                                  f.btnAssign.PerformClick()
+                                  Assert.Equal(1, Shown(f).Count)
+                                  Assert.False(f.btnApply.Enabled)
+                                  f.btnOkay.PerformClick()
+                                End Sub)
+    Ui.Run(Sub() h.ShowAssignments(1))
+    Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM Assignments WHERE WOID = 1")))
+  End Sub
+
+End Class

@@ -8,6 +8,8 @@ RUN="$ROOT/run"
 export MONO_IOMAP=all
 # libgdiplus with cairo text (scripts/install.sh builds it), for reports laid out in inches
 export MONO_CONFIG=/opt/eltalio-gdiplus/mono.config
+# The mail tests read the messages the SMTP server keeps here.
+export ELTALIO_MAILDIR="$RUN/mail"
 export PATH="$ROOT/stubs/explorer:$PATH"
 mkdir -p "$RUN/data" "$RUN/mail/cur" "$RUN/mail/new" "$RUN/mail/tmp" "$RUN/logs"
 

@@ -104,9 +104,18 @@ Public Class ReportDocument
         End Set
     End Property
 
+    ''' <summary>
+    ''' Mono gives the printer's default paper only to the first PrinterSettings of a process (later
+    ''' ones get A4), so there every report keeps the paper the first one got.
+    ''' </summary>
+    Private Shared mMonoPaper As PaperSize
+
     Public Sub New()
         MyBase.New()
         MyBase.PrinterSettings = New ReportPrinterSettings
+        If Type.GetType("Mono.Runtime") Is Nothing Then Return
+        If mMonoPaper Is Nothing Then mMonoPaper = DefaultPageSettings.PaperSize
+        DefaultPageSettings.PaperSize = mMonoPaper
     End Sub
 
     ''' <summary>The reports size their bands with PrinterSettings.CreateMeasurementGraphics.</summary>

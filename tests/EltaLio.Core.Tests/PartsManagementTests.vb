@@ -229,7 +229,7 @@ Public Class PartsManagementTests
   Public Sub ShowDocumentsMakesTheWorkOrderFolderWithItsSubFolders()
     Dim h As IEltaLio = Db.Host()
     Dim work As String = IO.Path.Combine(IO.Path.GetTempPath, "pmdocs" & Db.Database)
-    Environment.SetEnvironmentVariable("PATH", IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/explorer")) & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+    Environment.SetEnvironmentVariable("PATH", IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(PartsManagementTests).Assembly.Location), "../../../../../stubs/explorer")) & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
     Db.Scalar("UPDATE CompanyInfo SET WorkingFolder = @p0", work)
     Dim folder As String = IO.Path.Combine(work, "Documents", "1002")
     Try

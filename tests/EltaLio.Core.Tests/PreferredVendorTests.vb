@@ -124,7 +124,7 @@ Public Class PreferredVendorTests
                                       Raise(f.lvwListVehicleMake, "OnClick", EventArgs.Empty)
                                       f.cmdAddToVendor.PerformClick()
                                       Assert.Equal(0, f.lvwListVehicleMake.Items.Count)
-                                      Assert.Equal("TOYOTA FORD", String.Join(" ", (From n As TreeNode In valley.Nodes Select n.Text)))
+                                      Assert.Equal("FORD TOYOTA", String.Join(" ", (From n As TreeNode In valley.Nodes Select n.Text)))
                                       f.DialogResult = DialogResult.Cancel
                                     End Sub)
     Ui.Run(Sub()

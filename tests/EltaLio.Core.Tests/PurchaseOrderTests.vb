@@ -1,26 +1,287 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports Janus.Windows.GridEX
+Imports EltaLio.Core.Reports
+
+''' <summary>
+''' The purchase order jobs of issue 11 (order, add lines, edit, mark sent, print) as a user does them in
+''' Parts Management and EditPO, then the rules they rest on.
+''' </summary>
 Public Class PurchaseOrderTests
-  Shared Sub L(s As String)
-    IO.File.AppendAllText("/tmp/po11/probe/log.txt", s & vbLf)
+
+  Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+#Region " Acting as the user "
+
+  ''' <summary>Opens Parts Management on the work order and runs act in it (after act, the window must be closed).</summary>
+  Private Shared Sub InPartsManagement(ByVal h As IEltaLio, ByVal woid As Integer, ByVal act As Action(Of PartsManagement))
+    Ui.When(Of PartsManagement)(act)
+    Ui.Run(Sub() h.ShowPartsManagement(woid, ""))
   End Sub
+
+  ''' <summary>
+  ''' Clicks an explorer bar item where the mouse would; when it pops up menu, the menu is closed again
+  ''' and the item named by path (captions, submenu first) is chosen.
+  ''' </summary>
+  Private Shared Sub Click(ByVal bar As Janus.Windows.ExplorerBar.ExplorerBar, ByVal group As String, ByVal key As String, Optional ByVal menu As ContextMenu = Nothing, Optional ByVal path() As String = Nothing)
+    Dim shown As Boolean
+    Dim t As New Timer With {.Interval = 50}
+    AddHandler t.Tick, Sub()
+                         t.Dispose()
+                         GetType(ContextMenu).GetMethod("Hide", Hidden).Invoke(menu, Nothing)
+                       End Sub
+    Dim popped As EventHandler = Sub(s, e)
+                                   shown = True
+                                   t.Start()
+                                 End Sub
+    If menu IsNot Nothing Then AddHandler menu.Popup, popped
+    Dim r As Rectangle = bar.Groups(group).Items(key).Bounds
+    GetType(Control).GetMethod("OnMouseClick", Hidden).Invoke(bar, {New MouseEventArgs(MouseButtons.Left, 1, r.X + 3, r.Y + 3, 0)})
+    If menu Is Nothing Then Return
+    RemoveHandler menu.Popup, popped
+    Assert.True(shown, key & " popped up no menu")
+    Dim items As Menu.MenuItemCollection = menu.MenuItems
+    For Each caption As String In path
+      Dim found As MenuItem = Nothing
+      For Each m As MenuItem In items
+        If m.Text = caption Then found = m
+      Next
+      Assert.True(found IsNot Nothing, "no menu item " & caption)
+      If caption Is path(path.Length - 1) Then found.PerformClick() Else items = found.MenuItems
+    Next
+  End Sub
+
+  Private Shared Function View(ByVal grid As GridEX) As DataGridView
+    For Each c As Control In grid.Controls
+      If TypeOf c Is DataGridView Then Return CType(c, DataGridView)
+    Next
+    Return Nothing
+  End Function
+
+  ''' <summary>Selects the rows whose object matches, as a user's clicks do; returns how many.</summary>
+  Private Shared Function Pick(ByVal grid As GridEX, ByVal match As Func(Of Object, Boolean)) As Integer
+    Dim v As DataGridView = View(grid), n As Integer
+    v.ClearSelection()
+    For Each r As DataGridViewRow In v.Rows
+      Dim o As Object = CType(r.Tag, GridEXRow).DataRow
+      If o IsNot Nothing AndAlso match(o) Then
+        r.Selected = True
+        n += 1
+      End If
+    Next
+    Return n
+  End Function
+
+  ''' <summary>Types text into the cell under the column caption of the row whose object matches.</summary>
+  Private Shared Sub TypeIn(ByVal grid As GridEX, ByVal match As Func(Of Object, Boolean), ByVal caption As String, ByVal text As String)
+    Dim v As DataGridView = View(grid)
+    Pick(grid, match)
+    Dim col As Integer = -1
+    For Each c As DataGridViewColumn In v.Columns
+      If c.HeaderText = caption Then col = c.Index
+    Next
+    v.CurrentCell = v.SelectedRows(0).Cells(col)
+    Assert.True(v.BeginEdit(True), caption & " cannot be edited")
+    v.EditingControl.Text = text
+    v.EndEdit()
+  End Sub
+
+  Private Shared Sub Press(ByVal c As Control, ByVal key As Keys)
+    GetType(Control).GetMethod("OnKeyDown", Hidden).Invoke(c, {New KeyEventArgs(key)})
+  End Sub
+
+  Private Shared Function Line(ByVal n As Integer) As Func(Of Object, Boolean)
+    Return Function(o) TypeOf o Is Lineitem AndAlso CType(o, Lineitem).LineNumber = n
+  End Function
+
+  Private Shared Function Wo(ByVal f As PartsManagement) As Workorder
+    Return CType(f.gridLines.DataSource, Lineitems)(0).Parent
+  End Function
+
+  ''' <summary>The preview shows this order's form, renders and is closed.</summary>
+  Private Shared Sub ExpectPreview(ByVal number As String)
+    Ui.When(Of frmPreview)(Sub(p)
+                             Assert.Equal(number, CType(GetType(PurchaseOrderForm).GetField("mPO", Hidden).GetValue(p.Document), PurchaseOrder).Number)
+                             p.preview.Refresh()
+                             p.Close()
+                           End Sub)
+  End Sub
+
+  Private Shared Function PdfCount() As Integer
+    Return IO.Directory.GetFiles("/var/spool/cups-pdf/root", "*.pdf").Length
+  End Function
+
+#End Region
+
+#Region " Jobs "
+
   <Fact>
-  Public Sub Probe()
+  Public Sub OrderingFromAPreferredVendorNumbersTheNewPOFromTheCounterAndApplySavesIt()
     Dim h As IEltaLio = Db.Host()
-    Ui.When(Of PartsManagement)(Sub(f)
-      L("pm open")
-      Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
-      AddHandler t.Tick, Sub()
-        t.Stop()
-        L("timer tick; menu items " & f.cmenuLIOrder.MenuItems.Count)
-        GetType(ContextMenu).GetMethod("Hide", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.cmenuLIOrder, Nothing)
-      End Sub
-      t.Start()
-      f.cmenuLIOrder.Show(f.ebarMain, New Drawing.Point(5, 5))
-      L("show returned")
-      Ui.Answer("nested", DialogResult.OK, Sub(g) L("nested answered"))
-      Dim n As New Form With {.Text = "nested"}
-      L("nested: " & n.ShowDialog().ToString)
-      f.DialogResult = DialogResult.Cancel
-    End Sub)
-    Ui.Run(Sub() h.ShowPartsManagement(1, ""), 30)
+    InPartsManagement(h, 1, Sub(f)
+                              Assert.Equal(2, Pick(f.gridLines, Function(o) TypeOf o Is Lineitem AndAlso CType(o, Lineitem).LineNumber <= 2))
+                              Ui.When(Of EditPO)(Sub(e)
+                                                   Assert.Equal("1001", e.txtPONumber.Text)
+                                                   Assert.Equal("Parts Counter", e.txtAttention.Text)
+                                                   Assert.Equal(Today.AddDays(3), CDate(e.dtpDue.Text))
+                                                   Assert.StartsWith("Questions about this order", e.txtPOManager.Text)
+                                                   e.btnOkay.PerformClick()
+                                                 End Sub)
+                              Click(f.ebarMain, "LineItems", "Order", f.cmenuLIOrder, {"From a Preferred Vendor", "Metro Ford Parts"})
+                              Assert.Equal("1001", Wo(f).Lineitems(0).PONumber)
+                              f.btnApply.PerformClick()
+                              f.btnCancel.PerformClick()
+                            End Sub)
+    Assert.Equal(2, CInt(Db.Scalar("SELECT COUNT(*) FROM POLines L JOIN PurchaseOrders P ON P.POIndex = L.POIndexNo WHERE P.PONum = '1001' AND P.VendorID = 3 AND P.WOEntry = 1 AND P.AttnTo = 'Parts Counter'")))
+    Assert.Equal("1001", Db.Scalar("SELECT Description FROM AutoLook WHERE Type = 'POStart'"))
   End Sub
+
+  <Fact>
+  Public Sub OrderingFromAnyVendorNumbersTheNewPOFromTheWorkorderAndCancelUndoesIt()
+    Dim h As IEltaLio = Db.Host()
+    Db.Scalar("UPDATE AutoLook SET Description = '3' WHERE Type = 'POPrefix'")
+    Db.Scalar("UPDATE AutoLook SET Description = 'WOPO' WHERE Type = 'POStart'")
+    InPartsManagement(h, 2, Sub(f)
+                              Pick(f.gridLines, Line(4))
+                              Ui.When(Of EditPO)(Sub(e)
+                                                   Assert.Equal("Gar1002-1", e.txtPONumber.Text)
+                                                   Assert.Equal("Sales Desk", e.txtAttention.Text)
+                                                   e.btnCancel.PerformClick()
+                                                 End Sub)
+                              Click(f.ebarMain, "LineItems", "Order", f.cmenuLIOrder, {"From Any Vendor", "Ace Aftermarket Supply"})
+                              Dim w As Workorder = Wo(f)
+                              Assert.Equal(1, w.PurchaseOrders.Count)
+                              Assert.Equal("", w.Lineitems(3).PONumber)
+                              Assert.False(f.btnApply.Enabled)
+                              f.btnCancel.PerformClick()
+                            End Sub)
+    Assert.Equal("WOPO", Db.Scalar("SELECT Description FROM AutoLook WHERE Type = 'POStart'"))
+  End Sub
+
+  <Fact>
+  Public Sub LinesAreAddedToAnExistingPOFromTheOrderMenuAndFromEditPOsAddLine()
+    Dim h As IEltaLio = Db.Host()
+    For Each d As String In {"Trunk Lid Seal", "Bumper Bracket"}
+      Db.Scalar("INSERT INTO LineItems (WOID, LineNumber, Description, GLCode1, EstQty1, EstEach1, EstAmount1, PartNumber, Type, Revision, Status, Returned) VALUES (2, 5, @p0, 'PA', 1, 20, 20, @p1, 'OEM', 0, '', 0)", d, d.Substring(0, 4))
+    Next
+    InPartsManagement(h, 2, Sub(f)
+                              Pick(f.gridLines, Line(4))
+                              Click(f.ebarMain, "LineItems", "Order", f.cmenuLIOrder, {"On an Existing Purchase Order", "1000 - Valley Toyota Parts"})
+                              Dim w As Workorder = Wo(f)
+                              Assert.Equal("1000", w.Lineitems(3).PONumber)
+                              Assert.Equal(4, w.PurchaseOrders(0).Lines.Count)
+                              f.optViewPOs.Checked = True
+                              Pick(f.gridLines, Function(o) TypeOf o Is PurchaseOrder)
+                              Ui.When(Of EditPO)(Sub(e)
+                                                   Ui.When(Of AddLineToVIPO)(Sub(a)
+                                                                               Assert.Equal(2, Pick(a.gridLines, Function(o) True))
+                                                                               a.btnAdd.PerformClick()
+                                                                             End Sub)
+                                                   e.btnAdd.PerformClick()
+                                                   Assert.Equal(6, w.PurchaseOrders(0).Lines.Count)
+                                                   e.btnOkay.PerformClick()
+                                                 End Sub)
+                              GetType(Control).GetMethod("OnDoubleClick", Hidden).Invoke(f.gridLines, {EventArgs.Empty})
+                              f.btnOkay.PerformClick()
+                            End Sub)
+    Assert.Equal(6, CInt(Db.Scalar("SELECT COUNT(*) FROM POLines WHERE POIndexNo = 5")))
+  End Sub
+
+  <Fact>
+  Public Sub ShowPurchaseOrderEditsThePOAndItsLinesAndOkaySavesTheWorkorder()
+    Dim h As IEltaLio = Db.Host()
+    Ui.When(Of EditPO)(Sub(e)
+                         Assert.Equal("1000", e.txtPONumber.Text)
+                         e.txtAttention.Text = "Sam Counter"
+                         e.txtPOManager.Text = "Call Pat"
+                         e.txtDeliveryNotes.Text = "Front door"
+                         e.txtPONotes.Text = "Rush"
+                         e.ValidateChildren()
+                         Dim emblem As Func(Of Object, Boolean) = Function(o) CType(o, POLine).Description = "Trunk Emblem"
+                         TypeIn(e.gridLines, emblem, "Part #", "75441-XX")
+                         TypeIn(e.gridLines, emblem, "Type", "A/M")
+                         TypeIn(e.gridLines, emblem, "Notes", "Call first")
+                         Pick(e.gridLines, Function(o) CType(o, POLine).Description = "Tail Lamp RH")
+                         Press(View(e.gridLines), Keys.Delete)
+                         e.btnOkay.PerformClick()
+                       End Sub)
+    Ui.Run(Sub() h.ShowPurchaseOrder(2, 5))
+    Assert.Equal("Sam Counter|Front door|Rush", Db.Scalar("SELECT AttnTo + '|' + CAST(DeliveryNote AS varchar(50)) + '|' + CAST(PONotes AS varchar(50)) FROM PurchaseOrders WHERE POIndex = 5"))
+    Assert.Equal("Call Pat", Db.Scalar("SELECT CAST(Notes AS varchar(50)) FROM Notes WHERE Process = 'POContact'"))
+    Assert.Equal(2, CInt(Db.Scalar("SELECT COUNT(*) FROM POLines WHERE POIndexNo = 5")))
+    Assert.Equal("75441-XX|A/M|Call first", Db.Scalar("SELECT PartNumber + '|' + Type + '|' + CAST(LineNotes AS varchar(50)) FROM POLines WHERE Description = 'Trunk Emblem'"))
+    Assert.Equal("75441-XX", Db.Scalar("SELECT PartNumber FROM LineItems WHERE WOID = 2 AND LineNumber = 3"))
+    ' An order that is not on the work order opens nothing (an opened window would time out here).
+    Ui.Run(Sub() h.ShowPurchaseOrder(2, 99), 20)
+  End Sub
+
+  <Fact>
+  Public Sub MarkingAPOSentByFaxRecordsTheMethodAndTodayWithTheWorkorder()
+    Dim h As IEltaLio = Db.Host()
+    InPartsManagement(h, 2, Sub(f)
+                              f.optViewPOs.Checked = True
+                              Pick(f.gridLines, Function(o) TypeOf o Is PurchaseOrder)
+                              Click(f.ebarMain, "PurchaseOrders", "MarkPOSent", f.cmenuPOSent, {"By Fax"})
+                              f.btnOkay.PerformClick()
+                            End Sub)
+    Assert.Equal("By Fax " & Today.ToShortDateString, Db.Scalar("SELECT Confirmation FROM PurchaseOrders WHERE POIndex = 5"))
+  End Sub
+
+  <Fact>
+  Public Sub POsArePreviewedFromTheLinesThePOViewAndEditPOAndSeveralArePrinted()
+    Dim h As IEltaLio = Db.Host()
+    Dim pdfs As Integer = PdfCount()
+    InPartsManagement(h, 2, Sub(f)
+                              Pick(f.gridLines, Line(1))
+                              ExpectPreview("1000")
+                              Click(f.ebarMain, "LineItems", "PrintPOs")
+                              Pick(f.gridLines, Line(4))
+                              Ui.When(Of EditPO)(Sub(e)
+                                                   ExpectPreview("1001")
+                                                   e.btnPrintPO.PerformClick()
+                                                   e.btnOkay.PerformClick()
+                                                 End Sub)
+                              Click(f.ebarMain, "LineItems", "Order", f.cmenuLIOrder, {"From Any Vendor", "Ace Aftermarket Supply"})
+                              f.optViewPOs.Checked = True
+                              Pick(f.gridLines, Function(o) TypeOf o Is PurchaseOrder AndAlso CType(o, PurchaseOrder).Number = "1000")
+                              ExpectPreview("1000")
+                              Click(f.ebarMain, "PurchaseOrders", "PrintPOs")
+                              Assert.Equal(2, Pick(f.gridLines, Function(o) TypeOf o Is PurchaseOrder))
+                              Click(f.ebarMain, "PurchaseOrders", "PrintPOs")
+                              Ui.Answer("Save Changes", DialogResult.No)
+                              f.btnCancel.PerformClick()
+                            End Sub)
+    Dim until As Date = Now.AddSeconds(30)
+    While PdfCount() < pdfs + 2 AndAlso Now < until
+      Threading.Thread.Sleep(500)
+    End While
+    Assert.Equal(pdfs + 2, PdfCount())
+  End Sub
+
+  <Fact>
+  Public Sub ABlankedPONumberIsRefusedAtSaveAndF4ListsTheRule()
+    Dim h As IEltaLio = Db.Host()
+    InPartsManagement(h, 1, Sub(f)
+                              Pick(f.gridLines, Line(1))
+                              Ui.When(Of EditPO)(Sub(e)
+                                                   e.txtPONumber.Text = ""
+                                                   e.ValidateChildren()
+                                                   Ui.When(Of ErrorsDisplay)(Sub(d)
+                                                                               Assert.Equal("You must enter a value for PO Number", d.lbErrors.GetItemText(d.lbErrors.Items(0)))
+                                                                               d.btnClose.PerformClick()
+                                                                             End Sub)
+                                                   Press(e, Keys.F4)
+                                                   e.btnOkay.PerformClick()
+                                                 End Sub)
+                              Click(f.ebarMain, "LineItems", "Order", f.cmenuLIOrder, {"From a Preferred Vendor", "Metro Ford Parts"})
+                              Ui.Answer("", DialogResult.OK)
+                              f.btnApply.PerformClick()
+                              Ui.Answer("Save Changes", DialogResult.No)
+                              f.btnCancel.PerformClick()
+                            End Sub)
+    Assert.Equal(0, CInt(Db.Scalar("SELECT COUNT(*) FROM PurchaseOrders WHERE WOEntry = 1")))
+  End Sub
+
+#End Region
+
 End Class

@@ -32,42 +32,81 @@ Public Class ReportTests
   End Sub
 
   <Fact>
-  Public Sub ALongPurchaseOrderPagesAndThePreviewToolbarWorks()
+  Public Sub ALongReportPagesAndThePreviewToolbarWorks()
     Dim h As IEltaLio = Db.Host()
     For i As Integer = 4 To 45
       Db.Scalar("INSERT INTO POLines (POIndexNo, WOID, LineNumber, Description, PartNumber, Type, GLCode, QtyOrdered, LineNotes, IsBackOrdered) " &
                 "VALUES (5, 2, @p0, @p1, @p2, 'OEM', 'PA', 2, '', 0)", i, "Extra Part " & i, "XP-" & i)
     Next
-    Dim log As New List(Of String)
-    Ui.When(Function(f) Not TypeOf f Is frmPreview, Sub(f)
-                                                      log.Add(f.GetType.FullName & " [" & f.Text & "]")
-                                                      f.DialogResult = DialogResult.Cancel
-                                                    End Sub)
     Ui.When(Of frmPreview)(Sub(f)
                              f.Refresh()
                              Click(f, "Next")
-                             log.Add("next " & f.preview.StartPage)
-                             Click(f, "Next")
-                             log.Add("next " & f.preview.StartPage)
+                             Assert.Equal(1, f.preview.StartPage)
                              Click(f, "Previous")
-                             log.Add("prev " & f.preview.StartPage)
+                             Assert.Equal(0, f.preview.StartPage)
                              Click(f, "Actual Size")
-                             log.Add("actual " & f.preview.AutoZoom & f.preview.Zoom)
+                             Assert.Equal({False, 1.0, 1, 1}, {f.preview.AutoZoom, f.preview.Zoom, f.preview.Columns, f.preview.Rows})
                              Click(f, "Multi-Page")
-                             log.Add("multi " & f.preview.Columns & f.preview.Rows)
+                             Assert.Equal({True, 2, 2}, {f.preview.AutoZoom, f.preview.Columns, f.preview.Rows})
                              Click(f, "Single Page")
-                             log.Add("single " & f.preview.Columns & f.preview.Rows & f.preview.AutoZoom)
-                             Click(f, "Page Setup")
-                             log.Add("setup done")
+                             Assert.Equal({True, 1, 1}, {f.preview.AutoZoom, f.preview.Columns, f.preview.Rows})
                              Click(f, "Print")
+                             ' Page Setup shows the print dialog (on Mono it leaves the paper at A4 afterwards, so it comes last).
+                             Ui.Answer("Print", DialogResult.Cancel)
+                             Click(f, "Page Setup")
                              Click(f, "Close")
-                             log.Add("visible " & f.Visible)
                            End Sub)
-    Dim text As String = Printed(Sub() h.PrintPurchaseOrderForm(2, 5, Dest.Screen), "Extra Part 45")
-    IO.File.WriteAllLines("/tmp/rep/log.txt", log.ToArray)
-    IO.File.WriteAllText("/tmp/rep/long.txt", text)
-    Dim pages() As String = text.Split(ChrW(12))
+    Dim pages() As String = Printed(Sub() h.PrintPurchaseOrderForm(2, 5, Dest.Screen), "Extra Part 45").Split(ChrW(12))
     Assert.Equal(3, pages.Length)
+    ' The report header on page 1 only, the column captions on both, the footer below the last line of each page.
+    Assert.Matches("(?s)Attn: Dana Lee.*Line # +Description.*Extra Part 3\d.*Page 1\s*$", pages(0))
+    Assert.Matches("(?s)^\s*Line # +Description.*Extra Part 45.*Please quote our PO number.*Page 2\s*$", pages(1))
+    Assert.DoesNotContain("Attn:", pages(1))
+    Assert.DoesNotContain("Extra Part 45", pages(0))
+  End Sub
+
+  <Fact>
+  Public Sub PartsStatusReportPrintsEveryGroupWithCountsAndTotals()
+    Dim h As IEltaLio = Db.Host()
+    Dim text As String = Printed(Sub() h.PrintWOPartsStatusReport(2, Dest.Printer), "Workorder Parts Status")
+    Assert.Matches("1002 +Garcia, Maria +2019 Toyota Camry +4T1B11HK5KU000002 +Silver +\D?980\.00", text)
+    Assert.Matches("(?s)Received\s+1 +Rear Bumper Cover.*\D?310\.00\s+1 Received Parts[^\n]*\s+" &
+                   "Ordered\s+2 +Tail Lamp RH.*\D?260\.00\s+1 Ordered Parts[^\n]*\s+" &
+                   "Back Ordered\s+3 +Trunk Emblem.*\D?45\.00\s+1 Back Ordered Parts[^\n]*\s+" &
+                   "Not Ordered\s+4 +Bumper Reinforcement.*\D?165\.00\s+1 Parts Not Ordered\s+" &
+                   "Returned\s+2 +Tail Lamp RH +81551-06870 +Damaged.*\D?207\.00\s+1 Returned Parts", text)
+  End Sub
+
+  <Fact>
+  Public Sub RepairWorksheetPrintsTheLinesOfOneGLCodeAndRefusesABlankCode()
+    Dim h As IEltaLio = Db.Host()
+    Db.Scalar("UPDATE LineItems SET EstEach2 = 40 WHERE WOID = 2 AND LineNumber IN (1, 2)")
+    Dim text As String = Printed(Sub() h.PrintRepairWorksheetByTechForm(2, "LB", Dest.Printer), "Repair Worksheet for Tom Baker")
+    Assert.Contains("(LB)", text)
+    Assert.Matches("1 +Replace +Rear Bumper Cover +52159-06968 +OEM +LB +1\.50", text)
+    Assert.Matches("2 +Replace +Tail Lamp RH +81551-06870 +OEM +LB +0\.30", text)
+    Assert.DoesNotContain("Bumper Reinforcement", text)
+    Assert.Matches("\* Supplemented Lines +1\.80", text)
+    Assert.Contains("Rear bumper and right tail lamp.", text)
+    Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Sub() Ui.Run(Sub() h.PrintRepairWorksheetByTechForm(2, " ", Dest.Printer)))
+    Assert.IsType(Of NotSupportedException)(ex.InnerException)
+    Assert.Equal("GL Code supplied cannot be printed", ex.Message)
+  End Sub
+
+  <Fact>
+  Public Sub EditPOPrintPOOpensThePreview()
+    Dim h As IEltaLio = Db.Host()
+    Dim shown As Boolean
+    Ui.When(Of EditPO)(Sub(f)
+                         Ui.When(Of frmPreview)(Sub(p)
+                                                  shown = TypeOf p.Document Is PurchaseOrderForm
+                                                  Click(p, "Close")
+                                                End Sub)
+                         f.btnPrintPO.PerformClick()
+                         f.btnCancel.PerformClick()
+                       End Sub)
+    Ui.Run(Sub() h.ShowPurchaseOrder(2, 5))
+    Assert.True(shown)
   End Sub
 
   ''' <summary>Clicks the preview's toolbar button with this caption.</summary>

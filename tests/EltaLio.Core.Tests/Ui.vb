@@ -109,15 +109,19 @@ Public Module Ui
       End SyncLock
       If act IsNot Nothing Then
         Answered.Add(f)
-        Try
-          act(f)
-        Catch ex As Exception
-          ' A failed answer closes every window so that the call under test returns.
-          If Failure Is Nothing Then Failure = ex
-          For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
-            Application.OpenForms(i).DialogResult = DialogResult.Cancel
-          Next
-        End Try
+        ' Posted rather than run inside this tick, so the timer can still answer the windows
+        ' that the answer itself opens (Mono does not re-enter a busy timer).
+        f.BeginInvoke(New MethodInvoker(Sub()
+                                          Try
+                                            act(f)
+                                          Catch ex As Exception
+                                            ' A failed answer closes every window so that the call under test returns.
+                                            If Failure Is Nothing Then Failure = ex
+                                            For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+                                              Application.OpenForms(i).DialogResult = DialogResult.Cancel
+                                            Next
+                                          End Try
+                                        End Sub))
         Return
       End If
     Next

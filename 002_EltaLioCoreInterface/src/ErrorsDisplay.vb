@@ -34,7 +34,8 @@ Public Class ErrorsDisplay
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
-        ' Hide ends the modal loop without disposing the form.
-        Me.Hide()
+        ' Setting DialogResult ends the modal loop without disposing the form (under Mono a bare
+        ' Hide left the calling dialog unable to close).
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 End Class

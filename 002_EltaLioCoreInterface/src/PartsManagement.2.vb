@@ -445,8 +445,8 @@ Partial Public Class PartsManagement
     End Sub
 #Region " Toolbar Management "
     Private Sub gridLines_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridLines.SelectionChanged
-        ' The toolbar is adjusted only for line items, purchase orders and vendor invoices.
-        ' Misc costs and returns leave it as it is.
+        ' The toolbar is adjusted for line items, purchase orders, vendor invoices and returns.
+        ' Misc costs leave it as it is.
         Select Case mCurrentView
             Case ViewTypes.LineItems
                 AdjustLineItemView()
@@ -454,6 +454,8 @@ Partial Public Class PartsManagement
                 AdjustPurchaseOrderView()
             Case ViewTypes.VendorInvoice
                 AdjustVendorInvoiceView()
+            Case ViewTypes.Returns
+                AdjustReturnsView()
             Case ViewTypes.MiscCosts
         End Select
     End Sub

@@ -809,8 +809,6 @@ End Class
             .AddRule(AddressOf RuleMethods.ValueRequired, "Description", "Description")
             .AddRule(AddressOf RuleMethods.ValueMaxLength, "Description", New RuleMethods.MaxLengthArgs(75, "Description"))
             .AddRule(AddressOf RuleMethods.ValueIsDate, "Date", "Date")
-            ' Required, so a new cost is invalid until an invoice number is entered.
-            .AddRule(AddressOf RuleMethods.ValueRequired, "Invoice Number", "InvoiceNumber")
             .AddRule(AddressOf RuleMethods.ValueMaxLength, "Invoice Number", New RuleMethods.MaxLengthArgs(75, "InvoiceNumber"))
             .AddRule(AddressOf RuleMethods.ValueMaxLength, "Part Number", New RuleMethods.MaxLengthArgs(50, "PartNumber"))
         End With

@@ -337,6 +337,7 @@ Imports CSLA.DataPortal
 
         Dim PONumber As String = ""
         Dim autoIncrement As Boolean = False
+        Dim nextStart As String = ""
 
         dr = cn.GetReader(cmd)
 
@@ -385,7 +386,8 @@ Imports CSLA.DataPortal
 
                         Else
                             'Numerical Sequence
-                            PONumber &= (CInt(Val(dr("Description").ToString)) + 1).ToString
+                            nextStart = (CInt(Val(dr("Description").ToString)) + 1).ToString
+                            PONumber &= nextStart
                             autoIncrement = True
                         End If
 
@@ -398,12 +400,12 @@ Imports CSLA.DataPortal
         ' The reader is closed before the update command runs on the same connection.
         cn.CloseReader(dr)
 
-        ' Only the numeric scheme writes the new number back. The work-order scheme keeps no
-        ' counter.
+        ' Only the numeric scheme writes its new counter back, without the prefix. The work-order
+        ' scheme keeps no counter.
         If autoIncrement = True Then
             cmd = New SqlCommand("dbo.updatePOStart")
             cmd.CommandType = CommandType.StoredProcedure
-            cmd.Parameters.Add("@Description", PONumber)
+            cmd.Parameters.Add("@Description", nextStart)
             cn.ExecuteSQL(cmd)
         End If
 

@@ -15,7 +15,7 @@ Namespace Janus.Windows.GridEX
         Private mSource As Object
         Private mLists As New List(Of Object)
         Private mFilling, mInEvent, mLastCount As Integer
-        Private mInit, mPending As Boolean
+        Private mInit, mPending, mQuiet As Boolean
         Private mMode As SelectionMode
         Private mRowHeaders As InheritableBoolean
         Private mSelected As New List(Of GridEXRow)
@@ -132,7 +132,10 @@ Namespace Janus.Windows.GridEX
             mLayout = value
             If mInit Then Return
             If value IsNot Nothing Then value.Grid = Me
+            ' A layout switch alone raises no SelectionChanged: the rows may be the old list's until DataSource is set.
+            mQuiet = True
             Rebuild(True)
+            mQuiet = False
         End Sub
 
         Friend Function AllLayouts() As List(Of GridEXLayout)
@@ -484,7 +487,7 @@ Namespace Janus.Windows.GridEX
                 If same AndAlso now(i).DataRow IsNot mSelected(i).DataRow Then same = False
             Next
             mSelected = now
-            If Not same Then RaiseEvent SelectionChanged(Me, EventArgs.Empty)
+            If Not same AndAlso Not mQuiet Then RaiseEvent SelectionChanged(Me, EventArgs.Empty)
         End Sub
 #End Region
 

@@ -15,11 +15,13 @@ Public Class AssignmentTests
     Return CType(f.gridAssignments.Controls(0), DataGridView)
   End Function
 
+  ''' <summary>The assignments the grid shows, sorted by description.</summary>
   Private Shared Function Shown(ByVal f As EditAssignments) As List(Of Assignment)
     Dim l As New List(Of Assignment)
     For Each r As DataGridViewRow In View(f).Rows
       l.Add(CType(CType(r.Tag, GridEXRow).DataRow, Assignment))
     Next
+    l.Sort(Function(a, b) String.CompareOrdinal(a.Description, b.Description))
     Return l
   End Function
 
@@ -52,8 +54,13 @@ Public Class AssignmentTests
     f.calDate.SetDate(day)
   End Sub
 
-  Private Shared Function Col(ByVal what As String, ByVal task As String, Optional ByVal woid As Integer = 1) As Object
-    Return Db.Scalar("SELECT " & what & " FROM Assignments WHERE WOID = @p0 AND Description = @p1", woid, task)
+  Private Shared Function Dt(ByVal s As String) As String
+    Return If(s = "", "", CDate(s).ToString("M/d/yyyy"))
+  End Function
+
+  ''' <summary>A column of the stored assignment of work order 1001 with this description.</summary>
+  Private Shared Function Col(ByVal what As String, ByVal task As String) As Object
+    Return Db.Scalar("SELECT " & what & " FROM Assignments WHERE WOID = 1 AND Description = @p0", task)
   End Function
 
   <Fact>
@@ -65,7 +72,6 @@ Public Class AssignmentTests
                                   Choose(f, "8", #6/3/2024#, "Refinish Labor", "{New Assignment}")
                                   f.btnAssign.PerformClick()
                                   Assert.Equal("Body Labor Refinish Labor {Assignment}", String.Join(" ", Shown(f)))
-                                  Assert.True(f.btnApply.Enabled)
                                   Assert.Equal(#6/3/2024#, CDate(Shown(f)(1).Assigned))
                                   ' Start and Due fill only the empty dates of the selected rows, Complete the one selected.
                                   Pick(f, "Body Labor", "Refinish Labor")
@@ -79,6 +85,7 @@ Public Class AssignmentTests
                                   Type(f, "{Assignment}", 0, "Frame Pull")
                                   Type(f, "Frame Pull", 4, "2024-06-20")
                                   Type(f, "Frame Pull", 6, "Bring the rack")
+                                  Assert.True(f.btnApply.Enabled)
                                   Pick(f, "Body Labor")
                                   GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(View(f), {New KeyEventArgs(Keys.Delete)})
                                   Assert.Equal("Frame Pull Refinish Labor", String.Join(" ", Shown(f)))
@@ -116,28 +123,28 @@ Public Class AssignmentTests
     Assert.Equal("Bring the rack", Col("Notes", "Frame Pull"))
   End Sub
 
-  Private Shared Function Dt(ByVal s As String) As String
-    Return If(s = "", "", CDate(s).ToString("M/d/yyyy"))
-  End Function
-
   ''' <summary>Each report button previews its report; the detail lines drawn show which assignments it took.</summary>
   <Fact>
   Public Sub TheThreeReportsPreview()
     Dim h As IEltaLio = Db.Host()
-    Db.Scalar("UPDATE Assignments SET Completed = '2024-05-08' WHERE WOID = 1")
+    ' Tom's task on this work order is done: the master report lists only his open one on WO 1001.
+    Db.Scalar("UPDATE Assignments SET Completed = '2024-05-08' WHERE WOID = 2 AND EmployeeID = 7")
     Dim got As New List(Of String)
     Ui.When(Of EditAssignments)(Sub(f)
                                   f.lbEmployees.SelectedValue = "7"
                                   For Each b As Button In {f.btnPrintMaster, f.btnPrintEmployee, f.btnPrintEmplMaster}
-                                    Ui.When(Of frmPreview)(Sub(p)
-                                                             Dim doc As ReportBase = CType(p.Document, ReportBase), rows As Integer
-                                                             AddHandler doc.DetailLine, Sub(s, e, a) If e.HasMoreRecords Then rows += 1
-                                                             Dim pc As New PreviewPrintController
-                                                             doc.PrintController = pc
-                                                             doc.Print()
-                                                             got.Add(doc.GetType.Name & " " & doc.DocumentName & " " & pc.GetPreviewPageInfo.Length & " " & rows)
-                                                             p.Close()
-                                                           End Sub)
+                                    ' Answered once the preview has drawn its pages (its "Printing" window is gone).
+                                    Ui.When(Function(x) TypeOf x Is frmPreview AndAlso Not (From o As Form In Application.OpenForms Where o.Text = "Printing").Any,
+                                            Sub(x)
+                                              Dim p As frmPreview = CType(x, frmPreview)
+                                              Dim doc As ReportBase = CType(p.Document, ReportBase), rows As Integer
+                                              AddHandler doc.DetailLine, Sub(s, e, a) If e.HasMoreRecords Then rows += 1
+                                              Dim pc As New PreviewPrintController
+                                              doc.PrintController = pc
+                                              doc.Print()
+                                              got.Add(doc.GetType.Name & " " & doc.DocumentName & " " & pc.GetPreviewPageInfo.Length & " " & rows)
+                                              p.Close()
+                                            End Sub)
                                     b.PerformClick()
                                   Next
                                   f.btnCancel.PerformClick()

@@ -46,7 +46,7 @@ Public Class MiscCostVendorTests
                                  End Try
                                End Sub)
     Try
-      Ui.Run(Sub() h.ShowPartsManagement(2, ""))
+      Ui.Run(Sub() h.ShowPartsManagement(2, ""), 60)
     Finally
       If Failure IsNot Nothing Then Throw New Exception(Failure.Message, Failure)
     End Try
@@ -90,6 +90,11 @@ Public Class MiscCostVendorTests
     b.Focus()
     b.PerformClick()
   End Sub
+
+  ''' <summary>The text of a message box.</summary>
+  Private Shared Function Said(ByVal box As Form) As String
+    Return CStr(box.GetType.GetField("msgbox_text", Hidden).GetValue(box))
+  End Function
 
   Private Shared Function Costs(ByVal f As PartsManagement) As OtherCosts
     Return CType(f.gridLines.DataSource, OtherCosts)
@@ -136,6 +141,115 @@ Public Class MiscCostVendorTests
     Assert.Equal(0, CInt(Db.Scalar("SELECT VendorID FROM OtherCosts WHERE Description = 'Shop Rags' AND Qty = 2 AND Cost = 3.5 AND List = 5 AND GLCode = 'PA' AND InvoiceNo = ''")))
     Assert.Equal(3, CInt(Db.Scalar("SELECT VendorID FROM OtherCosts WHERE Description = 'Clip Kit' AND Cost = 12")))
     Assert.Equal(Date.Today, CDate(Db.Scalar("SELECT OtherDate FROM OtherCosts WHERE Description = 'Clip Kit'")))
+  End Sub
+
+  <Fact>
+  Public Sub DoubleClickEditsAMiscCostAndDeleteMiscCostRemovesIt()
+    OnParts(Sub(f)
+              f.optViewMiscs.Checked = True
+              Dim g As DataGridView = Grid(f)
+              g.Rows(0).Selected = True
+              Answer(Of EditMiscCost)(Sub(m)
+                                        Assert.Equal("Edit Miscellaneous Cost", m.Text)
+                                        Assert.Equal("Bumper Clips", m.txtDescription.Text)
+                                        Assert.Equal("ACE-100", m.txtInvoice.Text)
+                                        Assert.Equal("Ace Aftermarket Supply", m.lblVendorValue.Text)
+                                        Type(m.txtQty, "12")
+                                        Click(m.btnOkay)
+                                      End Sub)
+              Dim r As Drawing.Rectangle = g.GetCellDisplayRectangle(0, 0, False)
+              GetType(Control).GetMethod("OnMouseDoubleClick", Hidden).Invoke(g, New Object() {New MouseEventArgs(MouseButtons.Left, 2, r.X + 3, r.Y + 3, 0)})
+              f.btnApply.PerformClick()
+              Assert.Equal(12, CInt(Db.Scalar("SELECT Qty FROM OtherCosts WHERE Description = 'Bumper Clips'")))
+              f.optViewMiscs.Checked = True
+              Grid(f).Rows(0).Selected = True
+              ClickItem(f, "MiscCosts", "DeleteMiscCost")
+              Assert.Equal(0, Costs(f).Count)
+              f.btnApply.PerformClick()
+            End Sub)
+    Assert.Equal(0, CInt(Db.Scalar("SELECT COUNT(*) FROM OtherCosts WHERE WOEntryNumber = 2")))
+  End Sub
+
+  <Fact>
+  Public Sub AMiscCostWithoutDescriptionIsRefusedAndF4ListsTheRule()
+    OnParts(Sub(f)
+              f.optViewMiscs.Checked = True
+              Answer(Of EditMiscCost)(Sub(m)
+                                        Ui.Answer("", DialogResult.OK, Sub(b) Assert.StartsWith("This Other Cost entry is invalid. Please check your entries and try again. Press F4", Said(b)))
+                                        Click(m.btnOkay)
+                                        Assert.True(m.Visible)
+                                        Dim listed As New List(Of String)
+                                        Ui.When(Of ErrorsDisplay)(Sub(e)
+                                                                    For Each o As Object In e.lbErrors.Items
+                                                                      listed.Add(e.lbErrors.GetItemText(o))
+                                                                    Next
+                                                                    e.btnClose.PerformClick()
+                                                                  End Sub)
+                                        GetType(Control).GetMethod("OnKeyDown", Hidden).Invoke(m, New Object() {New KeyEventArgs(Keys.F4)})
+                                        Assert.Equal(New String() {"You must enter a value for Description"}, listed.ToArray)
+                                        Click(m.btnCancel)
+                                      End Sub)
+              Choose(f, "MiscCosts", "AddMiscCost", f.cmenuAddMisc, Sub() f.mitemAddMiscNoVendor.PerformClick())
+              Assert.Equal(1, Costs(f).Count)
+            End Sub)
+  End Sub
+
+  ''' <summary>The new vendor is in the Add Misc Cost menu's vendor list the next time it pops up.</summary>
+  Private Shared Sub Offered(ByVal f As PartsManagement, ByVal name As String)
+    f.optViewMiscs.Checked = True
+    Choose(f, "MiscCosts", "AddMiscCost", f.cmenuAddMisc, Sub() Item(f.mitemAddMiscVendor, name))
+  End Sub
+
+  <Fact>
+  Public Sub QuickAddVendorRefusesAnExistingNameThenInsertsTheVendorWhichTheMenusOfferAtOnce()
+    OnParts(Sub(f)
+              f.optViewPOs.Checked = True
+              Answer(Of QuickAddVendor)(Sub(q)
+                                          Assert.False(q.cmdAddVendor.Enabled)
+                                          Ui.Answer("Vendor Exists", DialogResult.OK, Sub(b) Assert.Equal("Vendor 'Ace Aftermarket Supply' exists under profile number 5", Said(b)))
+                                          Type(q.txtVendorName, "Ace Aftermarket Supply")
+                                          q.cmdAddVendor.Focus()
+                                          Assert.Same(q.txtVendorName, q.ActiveControl)
+                                          Type(q.txtVendorName, "Route 9 Auto Glass")
+                                          Click(q.cmdAddVendor)
+                                        End Sub)
+              Choose(f, "PurchaseOrders", "AddVendor", f.cmenuAddVendor, Sub() f.QuickAddVendor.PerformClick())
+              Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM Profile WHERE LastName = 'Route 9 Auto Glass' AND Type = 'Vendor' AND Inactive = 0")))
+              Offered(f, "Route 9 Auto Glass")
+            End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub AddVendorChecksThePhoneAndStoresEveryFieldWithTheStateFromStateList()
+    Dim states As String = IO.Path.Combine(Application.StartupPath, "stateList.txt")
+    IO.File.WriteAllText(states, "IL,IN,WI")
+    Try
+      OnParts(Sub(f)
+                f.optViewVIs.Checked = True
+                Answer(Of AddVendor)(Sub(v)
+                                       Assert.Equal(3, v.cboStates.Items.Count)
+                                       Assert.False(v.txtState.Visible)
+                                       Type(v.txtVendorName, "Route 9 Auto Glass", v.txtAddress1, "9 Route Nine", v.txtAddress2, "Unit B", v.txtCity, "Joliet")
+                                       v.cboStates.Focus()
+                                       v.cboStates.SelectedIndex = 1
+                                       v.cboStates.DroppedDown = False
+                                       Ui.Answer("Phone Number Invalid", DialogResult.OK, Sub(b) Assert.Equal("The phone number must be >6 and <11 numbers in length.", Said(b)))
+                                       Type(v.txtZipCode, "60431", v.txtPhone, "12345", v.txtEmailAddress, "")
+                                       Assert.Same(v.txtPhone, v.ActiveControl)
+                                       Type(v.txtPhone, "5551234567", v.txtEmailAddress, "glass@route9.example", v.txtProfitPercent, "15",
+                                            v.txtTerms, "Net 15", v.txtInvoicesDueIn, "20", v.txtPOsDueIn, "5")
+                                       Click(v.cmdAddVendor)
+                                       Assert.Equal("(555) 123-4567", v.txtPhone.Text)
+                                     End Sub)
+                Choose(f, "VendorInvoices", "AddVendor", f.cmenuAddVendor, Sub() f.AddVendor.PerformClick())
+                Assert.Equal("ROUTE 9 AUTO GLASS|(555) 123-4567|9 Route Nine|Unit B|Joliet|IN|60431|glass@route9.example|15|Net 15|20|5|0",
+                  CStr(Db.Scalar("SELECT UPPER(SortName) + '|' + PhonNum1 + '|' + Add1L1 + '|' + Add1L2 + '|' + Add1City + '|' + Add1State + '|' + Add1Zip + '|' + ProfileEA + '|' + " &
+                    "CAST(GLDiscountLevel AS varchar(9)) + '|' + Terms + '|' + CAST(DueDays AS varchar(9)) + '|' + CAST(DaysTillLate AS varchar(9)) + '|' + CAST(Inactive AS varchar(1)) FROM Profile WHERE LastName = 'Route 9 Auto Glass' AND Type = 'Vendor'")))
+                Offered(f, "Route 9 Auto Glass")
+              End Sub)
+    Finally
+      IO.File.Delete(states)
+    End Try
   End Sub
 
 End Class

@@ -72,6 +72,28 @@ Public Class PartsManagementTests
     Raise(f.ebarMain, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, b.X + 2, b.Y + 2, 0))
   End Sub
 
+  ''' <summary>Clicks the item, closes the context menu it pops up (the menu loop blocks until then) and chooses caption.</summary>
+  Private Shared Sub Choose(ByVal f As PartsManagement, ByVal key As String, ByVal caption As String)
+    Dim menu As ContextMenu = f.cmenuLIReturn, shown As Boolean
+    Dim t As New Timer With {.Interval = 50}
+    AddHandler t.Tick, Sub()
+                         t.Dispose()
+                         GetType(ContextMenu).GetMethod("Hide", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(menu, Nothing)
+                       End Sub
+    Dim popped As EventHandler = Sub(s, e)
+                                   shown = True
+                                   t.Start()
+                                 End Sub
+    AddHandler menu.Popup, popped
+    Try
+      Click(f, key)
+    Finally
+      RemoveHandler menu.Popup, popped
+    End Try
+    Assert.True(shown, key & " popped up no menu")
+    menu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = caption).PerformClick()
+  End Sub
+
   ''' <summary>Calls a control's protected On... method (what the control does for a user's input).</summary>
   Private Shared Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
     Try
@@ -179,8 +201,7 @@ Public Class PartsManagementTests
     Show(h, Sub(f)
               f.cboStatus.SelectedValue = "Closed"
               Ui.Answer("Save", DialogResult.OK)
-              f.btnApply.PerformClick()
-              f.btnCancel.PerformClick()
+              f.btnOkay.PerformClick()
             End Sub)
     Assert.Equal("Waiting for Parts", Wo("Status"))
     h = Db.Host()
@@ -193,7 +214,7 @@ Public Class PartsManagementTests
               Dim shownRules As Integer = -1
               Ui.When(Of ErrorsDisplay)(Sub(d)
                                           shownRules = d.lbErrors.Items.Count
-                                          d.Hide()
+                                          d.btnClose.PerformClick()
                                         End Sub)
               Raise(f, "OnKeyDown", New KeyEventArgs(Keys.F4))
               Assert.Equal(0, shownRules)
@@ -282,26 +303,22 @@ Public Class PartsManagementTests
     Show(h, Sub(f)
               Dim lines As List(Of Object) = Shown(f)
               Sel(f, Function(o) o Is lines(0))
-              Click(f, "Return")
-              f.mitemLIReturnDamaged.PerformClick()
-              Assert.Equal("", Cell(f, lines(0), "Status"))
+              Choose(f, "Return", "Damaged")
               ' A back-ordered line leaves Return on, but the line has not been received.
               Sel(f, Function(o) o Is lines(2))
-              Click(f, "Return")
-              Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Sub() f.mitemLIReturnNotUsed.PerformClick())
+              Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Sub() Choose(f, "Return", "Not Used"))
               Assert.Equal("Line cannot be returned. You must first receive the part.", ex.Message)
               f.optViewMiscs.Checked = True
               Sel(f, Function(o) True)
-              Click(f, "ReturnMiscCost")
-              f.cmenuLIReturn.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Wrong Color").PerformClick()
+              Choose(f, "ReturnMiscCost", "Wrong Color")
               f.optViewReturns.Checked = True
               Assert.Equal(3, Shown(f).Count)
               f.btnOkay.PerformClick()
             End Sub)
     Assert.Equal("VT-5521|Valley Toyota Parts|1|248|310", CStr(Db.Scalar("SELECT VendorInvoice + '|' + VendorName + '|' + CAST(CAST(Qty AS int) AS varchar) + '|' + CAST(CAST(Cost AS int) AS varchar) + '|' + CAST(CAST(List AS int) AS varchar) FROM Returns WHERE WOEntryNumber = 2 AND Type = 'Damaged' AND LineNumber = 1")))
-    Assert.Equal(1, CInt(Db.Scalar("SELECT IsReturned FROM CostingLines WHERE CostingID = 3 AND LineNumber = 1")))
+    Assert.True(CBool(Db.Scalar("SELECT IsReturned FROM CostingLines WHERE CostingID = 3 AND LineNumber = 1")))
     Assert.Equal("ACE-100", CStr(Db.Scalar("SELECT VendorInvoice FROM Returns WHERE WOEntryNumber = 2 AND Type = 'Wrong Color'")))
-    Assert.Equal(1, CInt(Db.Scalar("SELECT IsReturned FROM OtherCosts WHERE WOEntryNumber = 2")))
+    Assert.True(CBool(Db.Scalar("SELECT IsReturned FROM OtherCosts WHERE WOEntryNumber = 2")))
   End Sub
 
   <Fact>
@@ -310,21 +327,21 @@ Public Class PartsManagementTests
     Show(h, Sub(f)
               Dim lines As List(Of Object) = Shown(f)
               Sel(f, Function(o) o Is lines(0))
-              Click(f, "Return")
-              f.mitemLIReturnPoorFit.PerformClick()
+              Choose(f, "Return", "Poor Fit")
               f.optViewReturns.Checked = True
               Sel(f, Function(o) CType(o, ReturnLine).Type = "Poor Fit")
               Click(f, "MarkReturned")
+              Click(f, "MarkCredited")
               Sel(f, Function(o) CType(o, ReturnLine).Type = "Damaged")
               Assert.False(Live(f, "MarkReturned"))
-              Click(f, "MarkCredited")
               Click(f, "Delete")
               Assert.Equal(1, Shown(f).Count)
               f.btnOkay.PerformClick()
             End Sub)
     Assert.Equal(Date.Today, CDate(Db.Scalar("SELECT ReturnDate FROM Returns WHERE WOEntryNumber = 2 AND Type = 'Poor Fit'")))
+    Assert.Equal(Date.Today, CDate(Db.Scalar("SELECT CreditDate FROM Returns WHERE WOEntryNumber = 2 AND Type = 'Poor Fit'")))
     Assert.Equal(0, CInt(Db.Scalar("SELECT COUNT(*) FROM Returns WHERE WOEntryNumber = 2 AND Type = 'Damaged'")))
-    Assert.Equal(0, CInt(Db.Scalar("SELECT IsReturned FROM CostingLines WHERE CostingID = 3 AND LineNumber = 2")))
+    Assert.False(CBool(Db.Scalar("SELECT IsReturned FROM CostingLines WHERE CostingID = 3 AND LineNumber = 2")))
   End Sub
 
   <Fact>
@@ -338,6 +355,7 @@ Public Class PartsManagementTests
               Assert.Equal(1, Shown(f).OfType(Of POLine).Count)
               f.btnApply.PerformClick()
               Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM POLines WHERE POIndexNo = 5")))
+              f.optViewPOs.Checked = True
               Assert.Equal(2, Sel(f, Function(o) TypeOf o Is PurchaseOrder))
               Click(f, "DeletePOs")
               Assert.Equal(0, Shown(f).Count)

@@ -62,13 +62,12 @@ Public Class PreferredVendorTests
          End Sub)
     Assert.Equal(1, Count())
     Assert.Equal(1, Count("VendorID = 3"))
-    Dim h As IEltaLio = Db.Host()
-    Ui.When(Of EditPreferredVendor)(Sub(f)
-                                      Pick(f, "FORD", 3)
-                                      Raise(View(f), "OnKeyDown", New KeyEventArgs(Keys.Delete))
-                                      f.btnCancel.PerformClick()
-                                    End Sub)
-    Ui.Run(Sub() h.EditPreferredVendors())
+    ' On a fresh catalog: Cancel drops a delete.
+    Edit(Sub(f)
+           Pick(f, "FORD", 3)
+           Raise(View(f), "OnKeyDown", New KeyEventArgs(Keys.Delete))
+           f.btnCancel.PerformClick()
+         End Sub)
     Assert.Equal(3, Count())
   End Sub
 

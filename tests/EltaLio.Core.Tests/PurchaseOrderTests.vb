@@ -284,4 +284,52 @@ Public Class PurchaseOrderTests
 
 #End Region
 
+#Region " Rules "
+
+  <Fact>
+  Public Sub PONumbersFollowThePrefixAndStartSetup()
+    Db.Host()
+    Ui.Run(Sub()
+             Dim metro As IProfileVendor = Profile.GetProfile(3)
+             Dim w As Workorder = Workorder.GetWorkorder(2)
+             ' A text prefix goes before the counter, and the counter counts on from its own number.
+             Db.Scalar("UPDATE AutoLook SET Description = 'EL-' WHERE Type = 'POPrefix'")
+             w.PurchaseOrders.Add(w, metro)
+             w.PurchaseOrders.Add(w, metro)
+             Assert.Equal("EL-1002", w.PurchaseOrders(2).Number)
+             ' Work-order numbers: the plain number on a work order without POs, else "-n" past the numbers in use.
+             Db.Scalar("UPDATE AutoLook SET Description = 'None' WHERE Type = 'POPrefix'")
+             Db.Scalar("UPDATE AutoLook SET Description = 'WOPO' WHERE Type = 'POStart'")
+             w.PurchaseOrders(1).Number = "1002-3"
+             w.PurchaseOrders.Add(w, metro)
+             Assert.Equal("1002-4", w.PurchaseOrders(3).Number)
+             Dim w1 As Workorder = Workorder.GetWorkorder(1)
+             w1.PurchaseOrders.Add(w1, metro)
+             Assert.Equal("1001", w1.PurchaseOrders(0).Number)
+           End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub ThePOActionsFollowTheSelection()
+    Dim h As IEltaLio = Db.Host()
+    InPartsManagement(h, 2, Sub(f)
+                              Dim items As Janus.Windows.ExplorerBar.ExplorerBarItemCollection = f.ebarMain.Groups("LineItems").Items
+                              Pick(f.gridLines, Line(1))
+                              Assert.True(items("PrintPOs").Enabled AndAlso Not items("Order").Enabled)
+                              Pick(f.gridLines, Line(4))
+                              Assert.True(items("Order").Enabled AndAlso Not items("PrintPOs").Enabled)
+                              Pick(f.gridLines, Function(o) TypeOf o Is Lineitem AndAlso CType(o, Lineitem).PONumber <> "")
+                              Assert.False(items("PrintPOs").Enabled)
+                              f.optViewPOs.Checked = True
+                              items = f.ebarMain.Groups("PurchaseOrders").Items
+                              Pick(f.gridLines, Function(o) TypeOf o Is PurchaseOrder)
+                              Assert.True(items("MarkPOSent").Enabled AndAlso items("PrintPOs").Enabled AndAlso Not items("ReceiveParts").Enabled)
+                              Pick(f.gridLines, Function(o) TypeOf o Is POLine AndAlso CType(o, POLine).IsBackOrdered)
+                              Assert.True(items("ReceiveParts").Enabled AndAlso Not items("MarkPOSent").Enabled AndAlso Not items("PrintPOs").Enabled)
+                              f.btnCancel.PerformClick()
+                            End Sub)
+  End Sub
+
+#End Region
+
 End Class

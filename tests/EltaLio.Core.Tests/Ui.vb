@@ -8,7 +8,7 @@ Imports System.Threading
 ''' </summary>
 Public Module Ui
 
-  Private ReadOnly Work As New BlockingCollection(Of Action)
+  Private Work As BlockingCollection(Of Action)
   Private ReadOnly Waiting As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
   Private ReadOnly Answered As New HashSet(Of Form)
   Private UiThread As Thread
@@ -18,6 +18,7 @@ Public Module Ui
   ''' <summary>Runs act on the UI thread and waits; answers left unused at the end fail the test.</summary>
   Public Sub Run(ByVal act As Action, Optional ByVal seconds As Integer = 60)
     If UiThread Is Nothing Then
+      Work = New BlockingCollection(Of Action)
       UiThread = New Thread(AddressOf RunLoop) With {.IsBackground = True}
       UiThread.SetApartmentState(ApartmentState.STA)
       UiThread.Start()
@@ -42,8 +43,12 @@ Public Module Ui
                                    f.Close()
                                  End Sub))
       Next
-      done.Wait(10000)
-      Throw New TimeoutException("the UI call did not finish; open windows: " & titles)
+      SyncLock Waiting
+        Waiting.Clear()
+      End SyncLock
+      ' A thread still caught in a window's loop is left behind; the next call starts a new one.
+      If Not done.Wait(10000) Then UiThread = Nothing
+      Throw New TimeoutException("the UI call did not finish; open windows: " & titles, Failure)
     End If
     Dim left As Integer
     SyncLock Waiting
@@ -85,7 +90,8 @@ Public Module Ui
     Pump = New System.Windows.Forms.Timer With {.Interval = 100}
     AddHandler Pump.Tick, AddressOf Tick
     Pump.Start()
-    For Each act As Action In Work.GetConsumingEnumerable
+    Dim queue As BlockingCollection(Of Action) = Work
+    For Each act As Action In queue.GetConsumingEnumerable
       act()
       Application.DoEvents()
     Next

@@ -7,49 +7,19 @@ Imports System.Reflection
 Public Class MiscCostVendorTests
 
   Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-  Private Shared Failure As Exception
-
-  ''' <summary>
-  ''' Runs act from a timer of its own: Ui's answers run inside Ui's timer, which cannot tick again
-  ''' while one runs, so an answer that opens another window hands its work on to this.
-  ''' </summary>
-  Private Shared Sub Later(ByVal act As Action)
-    Dim t As New System.Windows.Forms.Timer With {.Interval = 50}
-    AddHandler t.Tick, Sub()
-                         t.Stop()
-                         Try
-                           act()
-                         Catch ex As Exception
-                           If Failure Is Nothing Then Failure = ex
-                           For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
-                             If Not TypeOf Application.OpenForms(i) Is PartsManagement Then Application.OpenForms(i).DialogResult = DialogResult.Cancel
-                           Next
-                         End Try
-                       End Sub
-    t.Start()
-  End Sub
-
-  Private Shared Sub Answer(Of T As Form)(ByVal act As Action(Of T))
-    Ui.When(Of T)(Sub(f) Later(Sub() act(f)))
-  End Sub
 
   ''' <summary>Opens work order 2 in Parts Management, runs act there, then closes it (unsaved changes dropped).</summary>
   Private Shared Sub OnParts(ByVal act As Action(Of PartsManagement))
     Dim h As IEltaLio = Db.Host()
-    Failure = Nothing
-    Answer(Of PartsManagement)(Sub(f)
-                                 Try
-                                   act(f)
-                                 Finally
-                                   If f.btnApply.Enabled Then Ui.Answer("Save Changes", DialogResult.No)
-                                   f.DialogResult = DialogResult.Cancel
-                                 End Try
-                               End Sub)
-    Try
-      Ui.Run(Sub() h.ShowPartsManagement(2, ""), 60)
-    Finally
-      If Failure IsNot Nothing Then Throw New Exception(Failure.Message, Failure)
-    End Try
+    Ui.When(Of PartsManagement)(Sub(f)
+                                  Try
+                                    act(f)
+                                  Finally
+                                    If f.btnApply.Enabled Then Ui.Answer("Save Changes", DialogResult.No)
+                                    f.DialogResult = DialogResult.Cancel
+                                  End Try
+                                End Sub)
+    Ui.Run(Sub() h.ShowPartsManagement(2, ""))
   End Sub
 
   ''' <summary>Clicks an Explorer Bar item as the mouse does, so the bar raises ItemClick.</summary>
@@ -60,14 +30,23 @@ Public Class MiscCostVendorTests
 
   ''' <summary>Clicks the Explorer Bar item, and in the context menu it pops up, runs pick (which chooses with PerformClick).</summary>
   Private Shared Sub Choose(ByVal f As PartsManagement, ByVal group As String, ByVal key As String, ByVal menu As ContextMenu, ByVal pick As Action)
-    Dim shown As Boolean = False
-    Later(Sub()
-            shown = True
-            Dim tracker As Object = GetType(Menu).GetProperty("Tracker", Hidden).GetValue(menu, Nothing)
-            tracker.GetType.GetMethod("Deactivate", Hidden).Invoke(tracker, Nothing)
-            pick()
-          End Sub)
+    ' The menu runs a loop of its own until it closes; a timer ticks inside that loop, closes it and picks.
+    Dim t As New System.Windows.Forms.Timer With {.Interval = 50}
+    Dim shown As Boolean = False, err As Exception = Nothing
+    AddHandler t.Tick, Sub()
+                         t.Stop()
+                         shown = True
+                         Dim tracker As Object = GetType(Menu).GetProperty("Tracker", Hidden).GetValue(menu, Nothing)
+                         tracker.GetType.GetMethod("Deactivate", Hidden).Invoke(tracker, Nothing)
+                         Try
+                           pick()
+                         Catch ex As Exception
+                           err = ex
+                         End Try
+                       End Sub
+    t.Start()
     ClickItem(f, group, key)
+    If err IsNot Nothing Then Throw New Exception(err.Message, err)
     Assert.True(shown, key & " popped up no menu")
   End Sub
 
@@ -112,7 +91,7 @@ Public Class MiscCostVendorTests
     OnParts(Sub(f)
               f.optViewMiscs.Checked = True
               Dim before As Integer = Costs(f).Count
-              Answer(Of EditMiscCost)(Sub(m)
+              Ui.When(Of EditMiscCost)(Sub(m)
                                         Assert.Equal("New Miscellaneous Cost", m.Text)
                                         Assert.Equal(Date.Today, CDate(m.dtpOtherDate.Value))
                                         Assert.Equal("PA - Parts", m.cboGLCodes.Text)
@@ -122,34 +101,37 @@ Public Class MiscCostVendorTests
                                         Click(m.btnOkay)
                                       End Sub)
               Choose(f, "MiscCosts", "AddMiscCost", f.cmenuAddMisc, Sub() f.mitemAddMiscNoVendor.PerformClick())
-              Answer(Of EditMiscCost)(Sub(m)
+              Ui.When(Of EditMiscCost)(Sub(m)
                                         Assert.Equal("Metro Ford Parts", m.lblVendorValue.Text)
                                         Type(m.txtDescription, "Clip Kit", m.txtQty, "1", m.txtCost, "12")
                                         Click(m.btnOkay)
                                       End Sub)
               Choose(f, "MiscCosts", "AddMiscCost", f.cmenuAddMisc, Sub() Item(f.mitemAddMiscVendor, "Metro Ford Parts").PerformClick())
-              Answer(Of EditMiscCost)(Sub(m)
+              Ui.When(Of EditMiscCost)(Sub(m)
                                         Assert.Equal("Valley Toyota Parts", m.lblVendorValue.Text)
                                         Click(m.btnCancel)
                                       End Sub)
-              Choose(f, "MiscCosts", "AddMiscCost", f.cmenuAddMisc, Sub() Item(f.mitemAddMiscPrefVendor, "Valley Toyota Parts").PerformClick())
+              Choose(f, "MiscCosts", "AddMiscCost", f.cmenuAddMisc, Sub()
+                                                                      Item(f.mitemAddMiscPrefVendor, "Metro Ford Parts")
+                                                                      Item(f.mitemAddMiscPrefVendor, "Valley Toyota Parts").PerformClick()
+                                                                    End Sub)
               Assert.Equal(before + 2, Costs(f).Count)
               Assert.Equal(before + 2, f.gridLines.RowCount)
               f.btnApply.PerformClick()
             End Sub)
     Assert.Equal(3, CInt(Db.Scalar("SELECT COUNT(*) FROM OtherCosts WHERE WOEntryNumber = 2")))
-    Assert.Equal(0, CInt(Db.Scalar("SELECT VendorID FROM OtherCosts WHERE Description = 'Shop Rags' AND Qty = 2 AND Cost = 3.5 AND List = 5 AND GLCode = 'PA' AND InvoiceNo = ''")))
-    Assert.Equal(3, CInt(Db.Scalar("SELECT VendorID FROM OtherCosts WHERE Description = 'Clip Kit' AND Cost = 12")))
+    Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM OtherCosts WHERE Description = 'Shop Rags' AND Qty = 2 AND Cost = 3.5 AND List = 5 AND GLCode = 'PA' AND InvoiceNo = '' AND VendorID = 0")))
+    Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM OtherCosts WHERE Description = 'Clip Kit' AND Cost = 12 AND VendorID = 3")))
     Assert.Equal(Date.Today, CDate(Db.Scalar("SELECT OtherDate FROM OtherCosts WHERE Description = 'Clip Kit'")))
   End Sub
 
   <Fact>
-  Public Sub DoubleClickEditsAMiscCostAndDeleteMiscCostRemovesIt()
+  Public Sub DoubleClickEditsAMiscCostReturnMiscCostReturnsItAndDeleteMiscCostRemovesIt()
     OnParts(Sub(f)
               f.optViewMiscs.Checked = True
               Dim g As DataGridView = Grid(f)
               g.Rows(0).Selected = True
-              Answer(Of EditMiscCost)(Sub(m)
+              Ui.When(Of EditMiscCost)(Sub(m)
                                         Assert.Equal("Edit Miscellaneous Cost", m.Text)
                                         Assert.Equal("Bumper Clips", m.txtDescription.Text)
                                         Assert.Equal("ACE-100", m.txtInvoice.Text)
@@ -163,6 +145,12 @@ Public Class MiscCostVendorTests
               Assert.Equal(12, CInt(Db.Scalar("SELECT Qty FROM OtherCosts WHERE Description = 'Bumper Clips'")))
               f.optViewMiscs.Checked = True
               Grid(f).Rows(0).Selected = True
+              Choose(f, "MiscCosts", "ReturnMiscCost", f.cmenuLIReturn, Sub() f.mitemLIReturnDamaged.PerformClick())
+              f.btnApply.PerformClick()
+              Assert.Equal("Damaged|ACE-100|5|PA", CStr(Db.Scalar("SELECT Type + '|' + VendorInvoice + '|' + CAST(VendorID AS varchar(5)) + '|' + GLCode FROM Returns WHERE Description = 'Bumper Clips'")))
+              Assert.True(CBool(Db.Scalar("SELECT IsReturned FROM OtherCosts WHERE Description = 'Bumper Clips'")))
+              f.optViewMiscs.Checked = True
+              Grid(f).Rows(0).Selected = True
               ClickItem(f, "MiscCosts", "DeleteMiscCost")
               Assert.Equal(0, Costs(f).Count)
               f.btnApply.PerformClick()
@@ -174,7 +162,7 @@ Public Class MiscCostVendorTests
   Public Sub AMiscCostWithoutDescriptionIsRefusedAndF4ListsTheRule()
     OnParts(Sub(f)
               f.optViewMiscs.Checked = True
-              Answer(Of EditMiscCost)(Sub(m)
+              Ui.When(Of EditMiscCost)(Sub(m)
                                         Ui.Answer("", DialogResult.OK, Sub(b) Assert.StartsWith("This Other Cost entry is invalid. Please check your entries and try again. Press F4", Said(b)))
                                         Click(m.btnOkay)
                                         Assert.True(m.Visible)
@@ -204,7 +192,7 @@ Public Class MiscCostVendorTests
   Public Sub QuickAddVendorRefusesAnExistingNameThenInsertsTheVendorWhichTheMenusOfferAtOnce()
     OnParts(Sub(f)
               f.optViewPOs.Checked = True
-              Answer(Of QuickAddVendor)(Sub(q)
+              Ui.When(Of QuickAddVendor)(Sub(q)
                                           Assert.False(q.cmdAddVendor.Enabled)
                                           Ui.Answer("Vendor Exists", DialogResult.OK, Sub(b) Assert.Equal("Vendor 'Ace Aftermarket Supply' exists under profile number 5", Said(b)))
                                           Type(q.txtVendorName, "Ace Aftermarket Supply")
@@ -226,7 +214,7 @@ Public Class MiscCostVendorTests
     Try
       OnParts(Sub(f)
                 f.optViewVIs.Checked = True
-                Answer(Of AddVendor)(Sub(v)
+                Ui.When(Of AddVendor)(Sub(v)
                                        Assert.Equal(3, v.cboStates.Items.Count)
                                        Assert.False(v.txtState.Visible)
                                        Type(v.txtVendorName, "Route 9 Auto Glass", v.txtAddress1, "9 Route Nine", v.txtAddress2, "Unit B", v.txtCity, "Joliet")
@@ -242,8 +230,8 @@ Public Class MiscCostVendorTests
                                        Assert.Equal("(555) 123-4567", v.txtPhone.Text)
                                      End Sub)
                 Choose(f, "VendorInvoices", "AddVendor", f.cmenuAddVendor, Sub() f.AddVendor.PerformClick())
-                Assert.Equal("ROUTE 9 AUTO GLASS|(555) 123-4567|9 Route Nine|Unit B|Joliet|IN|60431|glass@route9.example|15|Net 15|20|5|0",
-                  CStr(Db.Scalar("SELECT UPPER(SortName) + '|' + PhonNum1 + '|' + Add1L1 + '|' + Add1L2 + '|' + Add1City + '|' + Add1State + '|' + Add1Zip + '|' + ProfileEA + '|' + " &
+                Assert.Equal("Route 9 Auto Glass|(555) 123-4567|9 Route Nine|Unit B|Joliet|IN|60431|glass@route9.example|15|Net 15|20|5|0",
+                  CStr(Db.Scalar("SELECT SortName + '|' + PhonNum1 + '|' + Add1L1 + '|' + Add1L2 + '|' + Add1City + '|' + Add1State + '|' + Add1Zip + '|' + ProfileEA + '|' + " &
                     "CAST(GLDiscountLevel AS varchar(9)) + '|' + Terms + '|' + CAST(DueDays AS varchar(9)) + '|' + CAST(DaysTillLate AS varchar(9)) + '|' + CAST(Inactive AS varchar(1)) FROM Profile WHERE LastName = 'Route 9 Auto Glass' AND Type = 'Vendor'")))
                 Offered(f, "Route 9 Auto Glass")
               End Sub)

@@ -142,9 +142,21 @@ Public Class VendorInvoiceTests
                              f.btnOkay.PerformClick()
                            End Sub)
         Click(pm.ebarMain, "Receive")
+        ' On a PO: an invoice for the PO's vendor at once; Cancel undoes it.
+        SelectRows(pm.gridLines, Function(o) CType(o, Lineitem).Description = "Trunk Emblem")
+        Ui.When(Of EditVI)(Sub(f)
+                             Dim l As VILine = CType(f.gridLines.DataSource, VILines)(0)
+                             Assert.Equal(5, l.Parent.POID)
+                             Assert.Equal(36D, l.Cost)
+                             f.btnCancel.PerformClick()
+                           End Sub)
+        Click(pm.ebarMain, "Receive")
+        pm.optViewVIs.Checked = True
+        Assert.Equal(2, pm.gridLines.RowCount)
         pm.btnOkay.PerformClick()
       End Sub)
     Ui.Run(Sub() h.ShowPartsManagement(2, ""))
+    Assert.Equal(2, CInt(Sql("SELECT COUNT(*) FROM Costing WHERE WOEntry = 2")))
     Assert.Equal(132D, CDec(Db.Scalar("SELECT L.Cost FROM CostingLines L JOIN Costing C ON C.CostingID = L.CostingID WHERE C.InvoiceNo = 'VT-9000'")))
   End Sub
 
@@ -363,57 +375,6 @@ Public Class VendorInvoiceTests
         pm.btnCancel.PerformClick()
       End Sub)
     Ui.Run(Sub() h.ShowPartsManagement(2, ""))
-  End Sub
-
-  <Fact>
-  Public Sub Probe()
-    Dim h As IEltaLio = Db.Host()
-    Dim log As New List(Of String)
-    Ui.When(Of PartsManagement)(
-      Sub(pm)
-        Dim wo As Workorder = CType(GetType(PartsManagement).GetField("_mWorkorder", Flags).GetValue(pm), Workorder)
-        log.Add("start dirty " & wo.IsDirty)
-        pm.optViewVIs.Checked = True
-        Choose(pm.cmenuAddInvoice, Function() Item(pm.mitemAddVendor.MenuItems, "Valley Toyota Parts"))
-        Ui.When(Of EditVI)(Sub(f)
-                             log.Add("vi dirty " & wo.IsDirty)
-                             f.btnCancel.PerformClick()
-                           End Sub)
-        Click(pm.ebarMain, "AddVendorInvoice")
-        log.Add("after dirty " & wo.IsDirty & " count " & wo.VendorInvoices.Count)
-        Try
-          wo.CancelEdit()
-        Catch ex As Exception
-          log.Add(ex.ToString)
-        End Try
-        Ui.When(Of EditVI)(Sub(f)
-                             For Each l As VILine In CType(f.gridLines.DataSource, VILines)
-                               log.Add(l.ToString)
-                             Next
-                             Ui.When(Of AddNewLineToVIPO)(Sub(a)
-                                                            Type(a.txtDescription, "Shop Rags")
-                                                            Type(a.txtQty, "2")
-                                                            Type(a.txtList, "10")
-                                                            For Each l As VILine In CType(f.gridLines.DataSource, VILines)
-                                                              log.Add("in " & l.ToString)
-                                                            Next
-                                                            a.btnOkay.PerformClick()
-                                                          End Sub)
-                             Click(f.ebarMain, "AddNewLine")
-                             For Each l As VILine In CType(f.gridLines.DataSource, VILines)
-                               log.Add("after " & l.ToString)
-                             Next
-                             f.btnCancel.PerformClick()
-                           End Sub)
-        SelectRows(pm.gridLines, Function(o) TypeOf o Is VendorInvoice)
-        Raise(pm.gridLines, "OnDoubleClick", EventArgs.Empty)
-        pm.DialogResult = DialogResult.Cancel
-      End Sub)
-    Try
-      Ui.Run(Sub() h.ShowPartsManagement(2, ""), 30)
-    Finally
-      IO.File.WriteAllLines("/tmp/vi12/probe.txt", log.ToArray)
-    End Try
   End Sub
 
 End Class

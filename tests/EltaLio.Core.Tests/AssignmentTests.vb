@@ -134,7 +134,7 @@ Public Class AssignmentTests
                                   f.lbEmployees.SelectedValue = "7"
                                   For Each b As Button In {f.btnPrintMaster, f.btnPrintEmployee, f.btnPrintEmplMaster}
                                     ' Answered once the preview has drawn its pages (its "Printing" window is gone).
-                                    Ui.When(Function(x) TypeOf x Is frmPreview AndAlso Not (From o As Form In Application.OpenForms Where o.Text = "Printing").Any,
+                                    Ui.When(Function(x) TypeOf x Is frmPreview AndAlso Not (From o As Form In Application.OpenForms Where o.Visible AndAlso o.Text = "Printing").Any,
                                             Sub(x)
                                               Dim p As frmPreview = CType(x, frmPreview)
                                               Dim doc As ReportBase = CType(p.Document, ReportBase), rows As Integer

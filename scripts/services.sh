@@ -6,6 +6,8 @@
 ROOT=$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)
 RUN="$ROOT/run"
 export MONO_IOMAP=all
+# The shop's own locale where the machine names none (Mono takes the culture from LANG).
+case "${LANG:-C}" in C|C.*|POSIX) export LANG=en_US.UTF-8 ;; esac
 # libgdiplus with cairo text (scripts/install.sh builds it), for reports laid out in inches
 export MONO_CONFIG=/opt/eltalio-gdiplus/mono.config
 # The mail tests read the messages the SMTP server keeps here.

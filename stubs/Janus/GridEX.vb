@@ -12,6 +12,7 @@ Namespace Janus.Windows.GridEX
         Private mHeader As New Label
         Private mDesign, mLayout As GridEXLayout
         Private mColsFor As GridEXLayout
+        Private mLoading As Boolean
         Private mSource As Object
         Private mLists As New List(Of Object)
         Private mFilling, mInEvent, mLastCount As Integer
@@ -219,6 +220,7 @@ Namespace Janus.Windows.GridEX
         ''' <summary>Called by a table when captions (rows = False) or filter/columns (rows = True) change.</summary>
         Friend Sub TableChanged(ByVal rows As Boolean)
             If rows Then
+                StoreColumnSettings()
                 mColsFor = Nothing
                 Rebuild(False)
             ElseIf mColsFor Is mLayout Then
@@ -644,7 +646,7 @@ Namespace Janus.Windows.GridEX
 
         ''' <summary>Copies the shown widths and column order into the current layout's root table.</summary>
         Friend Sub StoreColumnSettings()
-            If mColsFor IsNot mLayout OrElse RootTable Is Nothing Then Return
+            If mLoading OrElse mColsFor IsNot mLayout OrElse RootTable Is Nothing Then Return
             Dim shown As List(Of GridEXColumn) = RootTable.Shown
             For i As Integer = 0 To Math.Min(shown.Count, mGrid.Columns.Count) - 1
                 shown(i).Width = mGrid.Columns(i).Width
@@ -689,6 +691,8 @@ Namespace Janus.Windows.GridEX
 
         ''' <summary>Applies settings written by SaveLayoutFile to the layouts of the same keys; other content is ignored.</summary>
         Public Sub LoadLayoutFile(ByVal stream As IO.Stream)
+            ' The grid's own columns are not copied back over what is loaded.
+            mLoading = True
             Try
                 Dim doc As New XmlDocument
                 doc.LoadXml(New IO.StreamReader(stream).ReadToEnd)
@@ -717,6 +721,7 @@ Namespace Janus.Windows.GridEX
                 Next
             Catch ex As Exception
             End Try
+            mLoading = False
             mColsFor = Nothing
             Rebuild(False)
         End Sub

@@ -1,7 +1,5 @@
-Imports System.Reflection
 Imports System.Linq
 Imports System.Drawing.Printing
-Imports Janus.Windows.GridEX
 Imports EltaLio.Core.Reports
 
 ''' <summary>
@@ -11,38 +9,17 @@ Imports EltaLio.Core.Reports
 ''' </summary>
 Public Class AssignmentTests
 
-  Private Shared Function View(ByVal f As EditAssignments) As DataGridView
-    Return CType(f.gridAssignments.Controls(0), DataGridView)
-  End Function
-
   ''' <summary>The assignments the grid shows, sorted by description.</summary>
   Private Shared Function Shown(ByVal f As EditAssignments) As List(Of Assignment)
-    Dim l As New List(Of Assignment)
-    For Each r As DataGridViewRow In View(f).Rows
-      l.Add(CType(CType(r.Tag, GridEXRow).DataRow, Assignment))
-    Next
+    Dim l As List(Of Assignment) = Drive.Shown(f.gridAssignments).Cast(Of Assignment).ToList
     l.Sort(Function(a, b) String.CompareOrdinal(a.Description, b.Description))
     Return l
   End Function
 
-  ''' <summary>Selects the grid rows of these tasks, as clicks and Ctrl+clicks do.</summary>
-  Private Shared Sub Pick(ByVal f As EditAssignments, ByVal ParamArray tasks() As String)
-    View(f).ClearSelection()
-    For Each r As DataGridViewRow In View(f).Rows
-      If Array.IndexOf(tasks, CType(CType(r.Tag, GridEXRow).DataRow, Assignment).Description) >= 0 Then r.Selected = True
-    Next
-  End Sub
-
-  ''' <summary>Types text into a cell of the row of this task through the cell editor, as a user does.</summary>
-  Private Shared Sub Type(ByVal f As EditAssignments, ByVal task As String, ByVal col As Integer, ByVal text As String)
-    Dim g As DataGridView = View(f)
-    For Each r As DataGridViewRow In g.Rows
-      If CType(CType(r.Tag, GridEXRow).DataRow, Assignment).Description = task Then g.CurrentCell = r.Cells(col)
-    Next
-    Assert.True(g.BeginEdit(False))
-    g.EditingControl.Text = text
-    g.EndEdit()
-  End Sub
+  ''' <summary>Matches the grid rows of these tasks.</summary>
+  Private Shared Function Tasks(ByVal ParamArray names() As String) As Func(Of Object, Boolean)
+    Return Function(o) Array.IndexOf(names, CType(o, Assignment).Description) >= 0
+  End Function
 
   ''' <summary>Picks the employee and the tasks in the lists and the date on the calendar.</summary>
   Private Shared Sub Choose(ByVal f As EditAssignments, ByVal employee As String, ByVal day As Date, ByVal ParamArray tasks() As String)
@@ -74,20 +51,20 @@ Public Class AssignmentTests
                                   Assert.Equal("Body Labor Refinish Labor {Assignment}", String.Join(" ", Shown(f)))
                                   Assert.Equal(#6/3/2024#, CDate(Shown(f)(1).Assigned))
                                   ' Start and Due fill only the empty dates of the selected rows, Complete the one selected.
-                                  Pick(f, "Body Labor", "Refinish Labor")
+                                  Pick(f.gridAssignments, Tasks("Body Labor", "Refinish Labor"))
                                   f.calDate.SetDate(#6/4/2024#)
                                   f.btnStart.PerformClick()
                                   f.btnDue.PerformClick()
-                                  Pick(f, "Refinish Labor")
+                                  Pick(f.gridAssignments, Tasks("Refinish Labor"))
                                   f.btnComplete.PerformClick()
                                   Assert.Equal("Body Labor 6/4/2024 5/8/2024 |Refinish Labor 6/4/2024 6/4/2024 6/4/2024|{Assignment}   ",
                                                String.Join("|", From a In Shown(f) Select a.Description & " " & Dt(a.Started) & " " & Dt(a.Due) & " " & Dt(a.Completed)))
-                                  Type(f, "{Assignment}", 0, "Frame Pull")
-                                  Type(f, "Frame Pull", 4, "2024-06-20")
-                                  Type(f, "Frame Pull", 6, "Bring the rack")
+                                  TypeIn(f.gridAssignments, Tasks("{Assignment}"), "Description", "Frame Pull")
+                                  TypeIn(f.gridAssignments, Tasks("Frame Pull"), "Due", "2024-06-20")
+                                  TypeIn(f.gridAssignments, Tasks("Frame Pull"), "Notes", "Bring the rack")
                                   Assert.True(f.btnApply.Enabled)
-                                  Pick(f, "Body Labor")
-                                  GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(View(f), {New KeyEventArgs(Keys.Delete)})
+                                  Pick(f.gridAssignments, Tasks("Body Labor"))
+                                  Press(View(f.gridAssignments), Keys.Delete)
                                   Assert.Equal("Frame Pull Refinish Labor", String.Join(" ", Shown(f)))
                                   f.optNotCompleted.Checked = True
                                   Assert.Equal("Frame Pull", String.Join(" ", Shown(f)))
@@ -102,7 +79,7 @@ Public Class AssignmentTests
                                   f.btnApply.PerformClick()
                                   Assert.False(f.btnApply.Enabled)
                                   Assert.Equal("Bring the rack", Col("Notes", "Frame Pull"))
-                                  Type(f, "Refinish Labor", 6, "Second coat")
+                                  TypeIn(f.gridAssignments, Tasks("Refinish Labor"), "Notes", "Second coat")
                                   f.btnOkay.PerformClick()
                                 End Sub)
     Ui.Run(Sub() h.ShowAssignments(1))
@@ -115,7 +92,7 @@ Public Class AssignmentTests
     Ui.When(Of EditAssignments)(Sub(f)
                                   Choose(f, "7", #6/5/2024#, "Mechanical Labor")
                                   f.btnAssign.PerformClick()
-                                  Type(f, "Frame Pull", 6, "")
+                                  TypeIn(f.gridAssignments, Tasks("Frame Pull"), "Notes", "")
                                   f.btnCancel.PerformClick()
                                 End Sub)
     Ui.Run(Sub() h.ShowAssignments(1))

@@ -1,61 +1,20 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Issue 14: misc costs and adding a vendor in Parts Management, entered through IEltaLio.ShowPartsManagement;
 ''' with issue 7's vendor menu dispatch (menu captions from LanguageService, AddNewVendor choosing on the caption).
 ''' </summary>
 Public Class MiscCostVendorTests
 
-  Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-
   ''' <summary>Opens work order 2 in Parts Management, runs act there, then closes it (unsaved changes dropped).</summary>
   Private Shared Sub OnParts(ByVal act As Action(Of PartsManagement))
-    Dim h As IEltaLio = Db.Host()
-    Ui.When(Of PartsManagement)(Sub(f)
-                                  Try
-                                    act(f)
-                                  Finally
-                                    If f.btnApply.Enabled Then Ui.Answer("Save Changes", DialogResult.No)
-                                    f.DialogResult = DialogResult.Cancel
-                                  End Try
-                                End Sub)
-    Ui.Run(Sub() h.ShowPartsManagement(2, ""))
+    InPartsManagement(Db.Host(), 2, Sub(f)
+                                      Try
+                                        act(f)
+                                      Finally
+                                        If f.btnApply.Enabled Then Ui.Answer("Save Changes", DialogResult.No)
+                                        f.DialogResult = DialogResult.Cancel
+                                      End Try
+                                    End Sub)
   End Sub
-
-  ''' <summary>Clicks an Explorer Bar item as the mouse does, so the bar raises ItemClick.</summary>
-  Private Shared Sub ClickItem(ByVal f As PartsManagement, ByVal group As String, ByVal key As String)
-    Dim r As Drawing.Rectangle = f.ebarMain.Groups(group).Items(key).Bounds
-    GetType(Control).GetMethod("OnMouseClick", Hidden).Invoke(f.ebarMain, New Object() {New MouseEventArgs(MouseButtons.Left, 1, r.Left + 4, r.Top + 4, 0)})
-  End Sub
-
-  ''' <summary>Clicks the Explorer Bar item, and in the context menu it pops up, runs pick (which chooses with PerformClick).</summary>
-  Private Shared Sub Choose(ByVal f As PartsManagement, ByVal group As String, ByVal key As String, ByVal menu As ContextMenu, ByVal pick As Action)
-    ' The menu runs a loop of its own until it closes; a timer ticks inside that loop, closes it and picks.
-    Dim t As New System.Windows.Forms.Timer With {.Interval = 50}
-    Dim shown As Boolean = False, err As Exception = Nothing
-    AddHandler t.Tick, Sub()
-                         t.Stop()
-                         shown = True
-                         Dim tracker As Object = GetType(Menu).GetProperty("Tracker", Hidden).GetValue(menu, Nothing)
-                         tracker.GetType.GetMethod("Deactivate", Hidden).Invoke(tracker, Nothing)
-                         Try
-                           pick()
-                         Catch ex As Exception
-                           err = ex
-                         End Try
-                       End Sub
-    t.Start()
-    ClickItem(f, group, key)
-    If err IsNot Nothing Then Throw New Exception(err.Message, err)
-    Assert.True(shown, key & " popped up no menu")
-  End Sub
-
-  Private Shared Function Item(ByVal menu As MenuItem, ByVal text As String) As MenuItem
-    For Each m As MenuItem In menu.MenuItems
-      If m.Text = text Then Return m
-    Next
-    Throw New Exception(text & " is not offered under " & menu.Text)
-  End Function
 
   ''' <summary>Types into each box in turn (control, text, control, text, ...), moving the focus as the Tab key does.</summary>
   Private Shared Sub Type(ParamArray ByVal boxesAndTexts() As Object)
@@ -70,20 +29,8 @@ Public Class MiscCostVendorTests
     b.PerformClick()
   End Sub
 
-  ''' <summary>The text of a message box.</summary>
-  Private Shared Function Said(ByVal box As Form) As String
-    Return CStr(box.GetType.GetField("msgbox_text", Hidden).GetValue(box))
-  End Function
-
   Private Shared Function Costs(ByVal f As PartsManagement) As OtherCosts
     Return CType(f.gridLines.DataSource, OtherCosts)
-  End Function
-
-  Private Shared Function Grid(ByVal f As PartsManagement) As DataGridView
-    For Each c As Control In f.gridLines.Controls
-      If TypeOf c Is DataGridView Then Return CType(c, DataGridView)
-    Next
-    Return Nothing
   End Function
 
   <Fact>
@@ -100,21 +47,19 @@ Public Class MiscCostVendorTests
                                         Type(m.txtDescription, "Shop Rags", m.txtQty, "2", m.txtCost, "3.5", m.txtList, "5")
                                         Click(m.btnOkay)
                                       End Sub)
-              Choose(f, "MiscCosts", "AddMiscCost", f.cmenuAddMisc, Sub() f.mitemAddMiscNoVendor.PerformClick())
+              Choose(f.ebarMain, "AddMiscCost", f.mitemAddMiscNoVendor)
               Ui.When(Of EditMiscCost)(Sub(m)
                                         Assert.Equal("Metro Ford Parts", m.lblVendorValue.Text)
                                         Type(m.txtDescription, "Clip Kit", m.txtQty, "1", m.txtCost, "12")
                                         Click(m.btnOkay)
                                       End Sub)
-              Choose(f, "MiscCosts", "AddMiscCost", f.cmenuAddMisc, Sub() Item(f.mitemAddMiscVendor, "Metro Ford Parts").PerformClick())
+              Choose(f.ebarMain, "AddMiscCost", f.mitemAddMiscVendor, "Metro Ford Parts")
               Ui.When(Of EditMiscCost)(Sub(m)
                                         Assert.Equal("Valley Toyota Parts", m.lblVendorValue.Text)
                                         Click(m.btnCancel)
                                       End Sub)
-              Choose(f, "MiscCosts", "AddMiscCost", f.cmenuAddMisc, Sub()
-                                                                      Item(f.mitemAddMiscPrefVendor, "Metro Ford Parts")
-                                                                      Item(f.mitemAddMiscPrefVendor, "Valley Toyota Parts").PerformClick()
-                                                                    End Sub)
+              Choose(f.ebarMain, "AddMiscCost", f.mitemAddMiscPrefVendor, "Valley Toyota Parts")
+              MenuEntry(f.mitemAddMiscPrefVendor, "Metro Ford Parts")
               Assert.Equal(before + 2, Costs(f).Count)
               Assert.Equal(before + 2, f.gridLines.RowCount)
               f.btnApply.PerformClick()
@@ -129,7 +74,7 @@ Public Class MiscCostVendorTests
   Public Sub DoubleClickEditsAMiscCostReturnMiscCostReturnsItAndDeleteMiscCostRemovesIt()
     OnParts(Sub(f)
               f.optViewMiscs.Checked = True
-              Dim g As DataGridView = Grid(f)
+              Dim g As DataGridView = View(f.gridLines)
               g.Rows(0).Selected = True
               Ui.When(Of EditMiscCost)(Sub(m)
                                         Assert.Equal("Edit Miscellaneous Cost", m.Text)
@@ -140,18 +85,18 @@ Public Class MiscCostVendorTests
                                         Click(m.btnOkay)
                                       End Sub)
               Dim r As Drawing.Rectangle = g.GetCellDisplayRectangle(0, 0, False)
-              GetType(Control).GetMethod("OnMouseDoubleClick", Hidden).Invoke(g, New Object() {New MouseEventArgs(MouseButtons.Left, 2, r.X + 3, r.Y + 3, 0)})
+              Raise(g, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, r.X + 3, r.Y + 3, 0))
               f.btnApply.PerformClick()
               Assert.Equal(12, CInt(Db.Scalar("SELECT Qty FROM OtherCosts WHERE Description = 'Bumper Clips'")))
               f.optViewMiscs.Checked = True
-              Grid(f).Rows(0).Selected = True
-              Choose(f, "MiscCosts", "ReturnMiscCost", f.cmenuLIReturn, Sub() f.mitemLIReturnDamaged.PerformClick())
+              View(f.gridLines).Rows(0).Selected = True
+              Choose(f.ebarMain, "ReturnMiscCost", f.mitemLIReturnDamaged)
               f.btnApply.PerformClick()
               Assert.Equal("Damaged|ACE-100|5|PA", CStr(Db.Scalar("SELECT Type + '|' + VendorInvoice + '|' + CAST(VendorID AS varchar(5)) + '|' + GLCode FROM Returns WHERE Description = 'Bumper Clips'")))
               Assert.True(CBool(Db.Scalar("SELECT IsReturned FROM OtherCosts WHERE Description = 'Bumper Clips'")))
               f.optViewMiscs.Checked = True
-              Grid(f).Rows(0).Selected = True
-              ClickItem(f, "MiscCosts", "DeleteMiscCost")
+              View(f.gridLines).Rows(0).Selected = True
+              ClickItem(f.ebarMain, "DeleteMiscCost")
               Assert.Equal(0, Costs(f).Count)
               f.btnApply.PerformClick()
             End Sub)
@@ -163,21 +108,13 @@ Public Class MiscCostVendorTests
     OnParts(Sub(f)
               f.optViewMiscs.Checked = True
               Ui.When(Of EditMiscCost)(Sub(m)
-                                        Ui.Answer("", DialogResult.OK, Sub(b) Assert.StartsWith("This Other Cost entry is invalid. Please check your entries and try again. Press F4", Said(b)))
+                                        ExpectMessage("This Other Cost entry is invalid. Please check your entries and try again. Press F4")
                                         Click(m.btnOkay)
                                         Assert.True(m.Visible)
-                                        Dim listed As New List(Of String)
-                                        Ui.When(Of ErrorsDisplay)(Sub(e)
-                                                                    For Each o As Object In e.lbErrors.Items
-                                                                      listed.Add(e.lbErrors.GetItemText(o))
-                                                                    Next
-                                                                    e.btnClose.PerformClick()
-                                                                  End Sub)
-                                        GetType(Control).GetMethod("OnKeyDown", Hidden).Invoke(m, New Object() {New KeyEventArgs(Keys.F4)})
-                                        Assert.Equal(New String() {"You must enter a value for Description"}, listed.ToArray)
+                                        Assert.Equal(New String() {"You must enter a value for Description"}, F4(m).ToArray)
                                         Click(m.btnCancel)
                                       End Sub)
-              Choose(f, "MiscCosts", "AddMiscCost", f.cmenuAddMisc, Sub() f.mitemAddMiscNoVendor.PerformClick())
+              Choose(f.ebarMain, "AddMiscCost", f.mitemAddMiscNoVendor)
               Assert.Equal(1, Costs(f).Count)
             End Sub)
   End Sub
@@ -185,7 +122,8 @@ Public Class MiscCostVendorTests
   ''' <summary>The new vendor is in the Add Misc Cost menu's vendor list the next time it pops up.</summary>
   Private Shared Sub Offered(ByVal f As PartsManagement, ByVal name As String)
     f.optViewMiscs.Checked = True
-    Choose(f, "MiscCosts", "AddMiscCost", f.cmenuAddMisc, Sub() Item(f.mitemAddMiscVendor, name))
+    Choose(f.ebarMain, "AddMiscCost", f.cmenuAddMisc)
+    MenuEntry(f.mitemAddMiscVendor, name)
   End Sub
 
   <Fact>
@@ -201,7 +139,7 @@ Public Class MiscCostVendorTests
                                           Type(q.txtVendorName, "Route 9 Auto Glass")
                                           Click(q.cmdAddVendor)
                                         End Sub)
-              Choose(f, "PurchaseOrders", "AddVendor", f.cmenuAddVendor, Sub() f.QuickAddVendor.PerformClick())
+              Choose(f.ebarMain, "AddVendor", f.QuickAddVendor)
               Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM Profile WHERE LastName = 'Route 9 Auto Glass' AND Type = 'Vendor' AND Inactive = 0")))
               Offered(f, "Route 9 Auto Glass")
             End Sub)
@@ -229,7 +167,7 @@ Public Class MiscCostVendorTests
                                        Click(v.cmdAddVendor)
                                        Assert.Equal("(555) 123-4567", v.txtPhone.Text)
                                      End Sub)
-                Choose(f, "VendorInvoices", "AddVendor", f.cmenuAddVendor, Sub() f.AddVendor.PerformClick())
+                Choose(f.ebarMain, "AddVendor", f.AddVendor)
                 Assert.Equal("Route 9 Auto Glass|(555) 123-4567|9 Route Nine|Unit B|Joliet|IN|60431|glass@route9.example|15|Net 15|20|5|0",
                   CStr(Db.Scalar("SELECT SortName + '|' + PhonNum1 + '|' + Add1L1 + '|' + Add1L2 + '|' + Add1City + '|' + Add1State + '|' + Add1Zip + '|' + ProfileEA + '|' + " &
                     "CAST(GLDiscountLevel AS varchar(9)) + '|' + Terms + '|' + CAST(DueDays AS varchar(9)) + '|' + CAST(DaysTillLate AS varchar(9)) + '|' + CAST(Inactive AS varchar(1)) FROM Profile WHERE LastName = 'Route 9 Auto Glass' AND Type = 'Vendor'")))

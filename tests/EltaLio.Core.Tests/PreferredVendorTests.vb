@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Linq
 Imports Janus.Windows.GridEX
 
@@ -8,31 +7,19 @@ Imports Janus.Windows.GridEX
 ''' </summary>
 Public Class PreferredVendorTests
 
-  Private Shared Function View(ByVal f As EditPreferredVendor) As DataGridView
-    Return CType(f.gridVendors.Controls(0), DataGridView)
-  End Function
-
   ''' <summary>The rows shown, as "MAKE vendor".</summary>
   Private Shared Function Rows(ByVal f As EditPreferredVendor) As String
     Dim l As New List(Of String)
-    For Each r As DataGridViewRow In View(f).Rows
+    For Each r As DataGridViewRow In View(f.gridVendors).Rows
       l.Add(CType(r.Tag, GridEXRow).Cells(0).Text & " " & CType(r.Tag, GridEXRow).Cells(1).Text)
     Next
     Return String.Join("|", l)
   End Function
 
-  ''' <summary>Clicks the row of this make and vendor, as a user does.</summary>
-  Private Shared Sub Pick(ByVal f As EditPreferredVendor, ByVal make As String, ByVal vendor As Integer)
-    View(f).ClearSelection()
-    For Each r As DataGridViewRow In View(f).Rows
-      Dim pv As PreferredVendor = CType(CType(r.Tag, GridEXRow).DataRow, PreferredVendor)
-      If pv.VehicleMake = make AndAlso pv.VendorID = vendor Then r.Selected = True
-    Next
-  End Sub
-
-  Private Shared Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
-    c.GetType.GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType}, Nothing).Invoke(c, {e})
-  End Sub
+  ''' <summary>Matches the grid row of this make and vendor.</summary>
+  Private Shared Function Preferred(ByVal make As String, ByVal vendor As Integer) As Func(Of Object, Boolean)
+    Return Function(o) CType(o, PreferredVendor).VehicleMake = make AndAlso CType(o, PreferredVendor).VendorID = vendor
+  End Function
 
   Private Shared Sub Edit(ByVal act As Action(Of EditPreferredVendor))
     Dim h As IEltaLio = Db.Host()
@@ -49,23 +36,23 @@ Public Class PreferredVendorTests
     Edit(Sub(f)
            Assert.Equal("FORD Metro Ford Parts|FORD Ace Aftermarket Supply|TOYOTA Valley Toyota Parts", Rows(f))
            Assert.False(f.btnApply.Enabled)
-           Pick(f, "TOYOTA", 4)
-           Raise(View(f), "OnKeyDown", New KeyEventArgs(Keys.Delete))
+           Pick(f.gridVendors, Preferred("TOYOTA", 4))
+           Press(View(f.gridVendors), Keys.Delete)
            Assert.Equal("FORD Metro Ford Parts|FORD Ace Aftermarket Supply", Rows(f))
            Assert.True(f.btnApply.Enabled)
            f.btnApply.PerformClick()
            Assert.False(f.btnApply.Enabled)
            Assert.Equal(0, Count("VendorID = 4"))
-           Pick(f, "FORD", 5)
-           Raise(View(f), "OnKeyDown", New KeyEventArgs(Keys.Delete))
+           Pick(f.gridVendors, Preferred("FORD", 5))
+           Press(View(f.gridVendors), Keys.Delete)
            f.btnOkay.PerformClick()
          End Sub)
     Assert.Equal(1, Count())
     Assert.Equal(1, Count("VendorID = 3"))
     ' On a fresh catalog: Cancel drops a delete.
     Edit(Sub(f)
-           Pick(f, "FORD", 3)
-           Raise(View(f), "OnKeyDown", New KeyEventArgs(Keys.Delete))
+           Pick(f.gridVendors, Preferred("FORD", 3))
+           Press(View(f.gridVendors), Keys.Delete)
            f.btnCancel.PerformClick()
          End Sub)
     Assert.Equal(3, Count())
@@ -91,7 +78,7 @@ Public Class PreferredVendorTests
   Public Sub DoubleClickAMakeThenRemoveVehicleMakeDeletesAllItsRows()
     Edit(Sub(f)
            Assert.False(f.cmdNukeVehicleMake.Visible)
-           Pick(f, "FORD", 5)
+           Pick(f.gridVendors, Preferred("FORD", 5))
            Raise(f.gridVendors, "OnDoubleClick", EventArgs.Empty)
            Assert.True(f.cmdNukeVehicleMake.Visible)
            f.cmdNukeVehicleMake.PerformClick()

@@ -1,6 +1,4 @@
-Imports System.Drawing
 Imports System.Reflection
-Imports Janus.Windows.GridEX
 Imports EltaLio.Core.Reports
 
 ''' <summary>
@@ -12,83 +10,6 @@ Public Class PurchaseOrderTests
   Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
 #Region " Acting as the user "
-
-  ''' <summary>Opens Parts Management on the work order and runs act in it (after act, the window must be closed).</summary>
-  Private Shared Sub InPartsManagement(ByVal h As IEltaLio, ByVal woid As Integer, ByVal act As Action(Of PartsManagement))
-    Ui.When(Of PartsManagement)(act)
-    Ui.Run(Sub() h.ShowPartsManagement(woid, ""))
-  End Sub
-
-  ''' <summary>
-  ''' Clicks an explorer bar item where the mouse would; when it pops up menu, the menu is closed again
-  ''' and the item named by path (captions, submenu first) is chosen.
-  ''' </summary>
-  Private Shared Sub Click(ByVal bar As Janus.Windows.ExplorerBar.ExplorerBar, ByVal group As String, ByVal key As String, Optional ByVal menu As ContextMenu = Nothing, Optional ByVal path() As String = Nothing)
-    Dim shown As Boolean
-    Dim t As New Timer With {.Interval = 50}
-    AddHandler t.Tick, Sub()
-                         t.Dispose()
-                         GetType(ContextMenu).GetMethod("Hide", Hidden).Invoke(menu, Nothing)
-                       End Sub
-    Dim popped As EventHandler = Sub(s, e)
-                                   shown = True
-                                   t.Start()
-                                 End Sub
-    If menu IsNot Nothing Then AddHandler menu.Popup, popped
-    Dim r As Rectangle = bar.Groups(group).Items(key).Bounds
-    GetType(Control).GetMethod("OnMouseClick", Hidden).Invoke(bar, {New MouseEventArgs(MouseButtons.Left, 1, r.X + 3, r.Y + 3, 0)})
-    If menu Is Nothing Then Return
-    RemoveHandler menu.Popup, popped
-    Assert.True(shown, key & " popped up no menu")
-    Dim items As Menu.MenuItemCollection = menu.MenuItems
-    For Each caption As String In path
-      Dim found As MenuItem = Nothing
-      For Each m As MenuItem In items
-        If m.Text = caption Then found = m
-      Next
-      Assert.True(found IsNot Nothing, "no menu item " & caption)
-      If caption Is path(path.Length - 1) Then found.PerformClick() Else items = found.MenuItems
-    Next
-  End Sub
-
-  Private Shared Function View(ByVal grid As GridEX) As DataGridView
-    For Each c As Control In grid.Controls
-      If TypeOf c Is DataGridView Then Return CType(c, DataGridView)
-    Next
-    Return Nothing
-  End Function
-
-  ''' <summary>Selects the rows whose object matches, as a user's clicks do; returns how many.</summary>
-  Private Shared Function Pick(ByVal grid As GridEX, ByVal match As Func(Of Object, Boolean)) As Integer
-    Dim v As DataGridView = View(grid), n As Integer
-    v.ClearSelection()
-    For Each r As DataGridViewRow In v.Rows
-      Dim o As Object = CType(r.Tag, GridEXRow).DataRow
-      If o IsNot Nothing AndAlso match(o) Then
-        r.Selected = True
-        n += 1
-      End If
-    Next
-    Return n
-  End Function
-
-  ''' <summary>Types text into the cell under the column caption of the row whose object matches.</summary>
-  Private Shared Sub TypeIn(ByVal grid As GridEX, ByVal match As Func(Of Object, Boolean), ByVal caption As String, ByVal text As String)
-    Dim v As DataGridView = View(grid)
-    Pick(grid, match)
-    Dim col As Integer = -1
-    For Each c As DataGridViewColumn In v.Columns
-      If c.HeaderText = caption Then col = c.Index
-    Next
-    v.CurrentCell = v.SelectedRows(0).Cells(col)
-    Assert.True(v.BeginEdit(True), caption & " cannot be edited")
-    v.EditingControl.Text = text
-    v.EndEdit()
-  End Sub
-
-  Private Shared Sub Press(ByVal c As Control, ByVal key As Keys)
-    GetType(Control).GetMethod("OnKeyDown", Hidden).Invoke(c, {New KeyEventArgs(key)})
-  End Sub
 
   Private Shared Function Line(ByVal n As Integer) As Func(Of Object, Boolean)
     Return Function(o) TypeOf o Is Lineitem AndAlso CType(o, Lineitem).LineNumber = n
@@ -127,7 +48,7 @@ Public Class PurchaseOrderTests
                                                    Assert.StartsWith("Questions about this order", e.txtPOManager.Text)
                                                    e.btnOkay.PerformClick()
                                                  End Sub)
-                              Click(f.ebarMain, "LineItems", "Order", f.cmenuLIOrder, {"From a Preferred Vendor", "Metro Ford Parts"})
+                              Choose(f.ebarMain, "Order", f.cmenuLIOrder, "From a Preferred Vendor", "Metro Ford Parts")
                               Assert.Equal("1001", Wo(f).Lineitems(0).PONumber)
                               f.btnApply.PerformClick()
                               f.btnCancel.PerformClick()
@@ -148,7 +69,7 @@ Public Class PurchaseOrderTests
                                                    Assert.Equal("Sales Desk", e.txtAttention.Text)
                                                    e.btnCancel.PerformClick()
                                                  End Sub)
-                              Click(f.ebarMain, "LineItems", "Order", f.cmenuLIOrder, {"From Any Vendor", "Ace Aftermarket Supply"})
+                              Choose(f.ebarMain, "Order", f.cmenuLIOrder, "From Any Vendor", "Ace Aftermarket Supply")
                               Dim w As Workorder = Wo(f)
                               Assert.Equal(1, w.PurchaseOrders.Count)
                               Assert.Equal("", w.Lineitems(3).PONumber)
@@ -166,7 +87,7 @@ Public Class PurchaseOrderTests
     Next
     InPartsManagement(h, 2, Sub(f)
                               Pick(f.gridLines, Line(4))
-                              Click(f.ebarMain, "LineItems", "Order", f.cmenuLIOrder, {"On an Existing Purchase Order", "1000 - Valley Toyota Parts"})
+                              Choose(f.ebarMain, "Order", f.cmenuLIOrder, "On an Existing Purchase Order", "1000 - Valley Toyota Parts")
                               Dim w As Workorder = Wo(f)
                               Assert.Equal("1000", w.Lineitems(3).PONumber)
                               Assert.Equal(4, w.PurchaseOrders(0).Lines.Count)
@@ -181,7 +102,7 @@ Public Class PurchaseOrderTests
                                                    Assert.Equal(6, w.PurchaseOrders(0).Lines.Count)
                                                    e.btnOkay.PerformClick()
                                                  End Sub)
-                              GetType(Control).GetMethod("OnDoubleClick", Hidden).Invoke(f.gridLines, {EventArgs.Empty})
+                              Raise(f.gridLines, "OnDoubleClick", EventArgs.Empty)
                               f.btnOkay.PerformClick()
                             End Sub)
     Assert.Equal(6, CInt(Db.Scalar("SELECT COUNT(*) FROM POLines WHERE POIndexNo = 5")))
@@ -198,7 +119,7 @@ Public Class PurchaseOrderTests
                          e.txtPONotes.Text = "Rush"
                          e.ValidateChildren()
                          Dim emblem As Func(Of Object, Boolean) = Function(o) CType(o, POLine).Description = "Trunk Emblem"
-                         TypeIn(e.gridLines, emblem, "Part #", "75441-XX")
+                         TypeIn(e.gridLines, emblem, "PartNumber", "75441-XX")
                          TypeIn(e.gridLines, emblem, "Type", "A/M")
                          TypeIn(e.gridLines, emblem, "Notes", "Call first")
                          Pick(e.gridLines, Function(o) CType(o, POLine).Description = "Tail Lamp RH")
@@ -221,7 +142,7 @@ Public Class PurchaseOrderTests
     InPartsManagement(h, 2, Sub(f)
                               f.optViewPOs.Checked = True
                               Pick(f.gridLines, Function(o) TypeOf o Is PurchaseOrder)
-                              Click(f.ebarMain, "PurchaseOrders", "MarkPOSent", f.cmenuPOSent, {"By Fax"})
+                              Choose(f.ebarMain, "MarkPOSent", f.cmenuPOSent, "By Fax")
                               f.btnOkay.PerformClick()
                             End Sub)
     Assert.Equal("By Fax " & Today.ToShortDateString, Db.Scalar("SELECT Confirmation FROM PurchaseOrders WHERE POIndex = 5"))
@@ -234,20 +155,20 @@ Public Class PurchaseOrderTests
     InPartsManagement(h, 2, Sub(f)
                               Pick(f.gridLines, Line(1))
                               ExpectPreview("1000")
-                              Click(f.ebarMain, "LineItems", "PrintPOs")
+                              ClickItem(f.ebarMain, "PrintPOs")
                               Pick(f.gridLines, Line(4))
                               Ui.When(Of EditPO)(Sub(e)
                                                    ExpectPreview("1001")
                                                    e.btnPrintPO.PerformClick()
                                                    e.btnOkay.PerformClick()
                                                  End Sub)
-                              Click(f.ebarMain, "LineItems", "Order", f.cmenuLIOrder, {"From Any Vendor", "Ace Aftermarket Supply"})
+                              Choose(f.ebarMain, "Order", f.cmenuLIOrder, "From Any Vendor", "Ace Aftermarket Supply")
                               f.optViewPOs.Checked = True
                               Pick(f.gridLines, Function(o) TypeOf o Is PurchaseOrder AndAlso CType(o, PurchaseOrder).Number = "1000")
                               ExpectPreview("1000")
-                              Click(f.ebarMain, "PurchaseOrders", "PrintPOs")
+                              ClickItem(f.ebarMain, "PrintPOs")
                               Assert.Equal(2, Pick(f.gridLines, Function(o) TypeOf o Is PurchaseOrder))
-                              Click(f.ebarMain, "PurchaseOrders", "PrintPOs")
+                              ClickItem(f.ebarMain, "PrintPOs")
                               Ui.Answer("Save Changes", DialogResult.No)
                               f.btnCancel.PerformClick()
                             End Sub)
@@ -266,14 +187,10 @@ Public Class PurchaseOrderTests
                               Ui.When(Of EditPO)(Sub(e)
                                                    e.txtPONumber.Text = ""
                                                    e.ValidateChildren()
-                                                   Ui.When(Of ErrorsDisplay)(Sub(d)
-                                                                               Assert.Equal("You must enter a value for PO Number", d.lbErrors.GetItemText(d.lbErrors.Items(0)))
-                                                                               d.btnClose.PerformClick()
-                                                                             End Sub)
-                                                   Press(e, Keys.F4)
+                                                   Assert.Equal("You must enter a value for PO Number", F4(e)(0))
                                                    e.btnOkay.PerformClick()
                                                  End Sub)
-                              Click(f.ebarMain, "LineItems", "Order", f.cmenuLIOrder, {"From a Preferred Vendor", "Metro Ford Parts"})
+                              Choose(f.ebarMain, "Order", f.cmenuLIOrder, "From a Preferred Vendor", "Metro Ford Parts")
                               Ui.Answer("", DialogResult.OK)
                               f.btnApply.PerformClick()
                               Ui.Answer("Save Changes", DialogResult.No)

@@ -6,12 +6,11 @@ Imports System.Reflection
 Public Class SetupTests
 
   Private Shared ReadOnly Profiles As String = IO.Path.Combine(Application.StartupPath, "SecurityProfiles.xml")
-  Private Shared Failure As Exception
 
   ''' <summary>Clicks c as a user does, on its shown tab (its handler reads markers, which read visible only there).</summary>
   Private Shared Sub Click(ByVal c As Control, Optional ByVal handler As String = "OnClick")
     If TypeOf c.Parent Is TabPage Then CType(c.Parent.Parent, TabControl).SelectedTab = CType(c.Parent, TabPage)
-    GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
+    Raise(c, handler, EventArgs.Empty)
   End Sub
 
   Private Shared Sub MenuOn(ByVal f As Setup_UsersSecurity, ByVal area As Label, ByVal item As MenuItem)
@@ -21,37 +20,22 @@ Public Class SetupTests
   End Sub
 
   Private Shared Sub Show(ByVal h As IEltaLio)
-    Failure = Nothing
-    Try
-      Ui.Run(Sub() h.ShowAutoFocusSetup(Db.Server, Db.Database, "admin", "admin"))
-    Finally
-      If Failure IsNot Nothing Then Throw New Exception(Failure.Message, Failure)
-    End Try
-  End Sub
-
-  ''' <summary>Runs act once the answer has returned, so that the windows it opens are answered too; then closes f.</summary>
-  Private Shared Sub Later(ByVal f As Form, ByVal act As Action)
-    f.BeginInvoke(New MethodInvoker(Sub()
-                                      Try
-                                        act()
-                                      Catch ex As Exception
-                                        If Failure Is Nothing Then Failure = ex
-                                      End Try
-                                      f.DialogResult = DialogResult.Cancel
-                                    End Sub))
+    Ui.Run(Sub() h.ShowAutoFocusSetup(Db.Server, Db.Database, "admin", "admin"))
   End Sub
 
   ''' <summary>Opens the clerk's Setup_UsersSecurity from the Security panel and runs act on its privileges tab.</summary>
   Private Shared Sub OnClerk(ByVal act As Action(Of Setup_UsersSecurity))
     Dim h As IEltaLio = Db.Host()
-    Ui.When(Of AutoFocus_Setup)(Sub(f) Later(f, Sub()
-                                                  f.lsvSetup_Security_Users.Items(0).Selected = True
-                                                  f.mnuUserSecurity_ModifyUser.PerformClick()
-                                                End Sub))
-    Ui.When(Of Setup_UsersSecurity)(Sub(f) Later(f, Sub()
-                                                      f.TabControl1.SelectedIndex = 1
-                                                      act(f)
-                                                    End Sub))
+    Ui.When(Of AutoFocus_Setup)(Sub(f)
+                                  f.lsvSetup_Security_Users.Items(0).Selected = True
+                                  f.mnuUserSecurity_ModifyUser.PerformClick()
+                                  f.DialogResult = DialogResult.Cancel
+                                End Sub)
+    Ui.When(Of Setup_UsersSecurity)(Sub(f)
+                                      f.TabControl1.SelectedIndex = 1
+                                      act(f)
+                                      f.DialogResult = DialogResult.Cancel
+                                    End Sub)
     Show(h)
   End Sub
 
@@ -106,18 +90,19 @@ Public Class SetupTests
       Db.Scalar("INSERT INTO Users (UserID, UserName, FullName, TotalLogins) VALUES (@p0, @p0, 'Parts Runner', 3)", u)
     Next
     Db.Scalar("UPDATE Users SET TotalLogins = 7, LastLoggedIn = @p0, PinNavigator = 1 WHERE UserID = 'clerk'", New Date(2024, 3, 5))
-    Ui.When(Of AutoFocus_Setup)(Sub(f) Later(f, Sub()
-                                                  Dim names As New List(Of String)
-                                                  For Each it As ListViewItem In f.lsvSetup_Security_Users.Items
-                                                    names.Add(it.Text)
-                                                  Next
-                                                  Assert.Equal("clerk parts", String.Join(" ", names.ToArray))
-                                                  f.lsvSetup_Security_Users.Items(0).Selected = True
-                                                  Click(f.lsvSetup_Security_Users, "OnDoubleClick")
-                                                  f.lsvSetup_Security_Users.Items(0).Selected = False
-                                                  f.lsvSetup_Security_Users.Items(1).Selected = True
-                                                  f.mnuUserSecurity_ModifyUser.PerformClick()
-                                                End Sub))
+    Ui.When(Of AutoFocus_Setup)(Sub(f)
+                                  Dim names As New List(Of String)
+                                  For Each it As ListViewItem In f.lsvSetup_Security_Users.Items
+                                    names.Add(it.Text)
+                                  Next
+                                  Assert.Equal("clerk parts", String.Join(" ", names.ToArray))
+                                  f.lsvSetup_Security_Users.Items(0).Selected = True
+                                  Click(f.lsvSetup_Security_Users, "OnDoubleClick")
+                                  f.lsvSetup_Security_Users.Items(0).Selected = False
+                                  f.lsvSetup_Security_Users.Items(1).Selected = True
+                                  f.mnuUserSecurity_ModifyUser.PerformClick()
+                                  f.DialogResult = DialogResult.Cancel
+                                End Sub)
     Ui.When(Of Setup_UsersSecurity)(Sub(f)
                                       Assert.Equal("User Security for Front Desk Clerk", f.Text)
                                       Assert.Equal("2|7|" & New Date(2024, 3, 5).ToShortDateString & "|clerk|Front Desk Clerk|User",
@@ -196,7 +181,7 @@ Public Class SetupTests
     Try
       Dim text As String = Nothing
       OnClerk(Sub(f)
-                Ui.Answer("General Exception Profile Settings XNL File", DialogResult.OK, Sub(m) text = CStr(m.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m)))
+                Ui.Answer("General Exception Profile Settings XNL File", DialogResult.OK, Sub(m) text = Said(m))
                 Ui.Answer("Profile XML Read Error", DialogResult.OK)
                 Click(f.lblPriveleges_GLSetup)
                 SetRole(f, "User")

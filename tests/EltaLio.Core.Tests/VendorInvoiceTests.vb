@@ -1,5 +1,3 @@
-Imports System.Reflection
-Imports Janus.Windows.ExplorerBar
 Imports Janus.Windows.GridEX
 
 ''' <summary>
@@ -9,69 +7,10 @@ Imports Janus.Windows.GridEX
 ''' </summary>
 Public Class VendorInvoiceTests
 
-  Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-
-  ''' <summary>Clicks an enabled ExplorerBar item the way a mouse click reaches it.</summary>
-  Private Shared Sub Click(ByVal bar As ExplorerBar, ByVal key As String)
-    For Each g As ExplorerBarGroup In bar.Groups
-      If Not g.Visible OrElse g.Items(key) Is Nothing Then Continue For
-      Assert.True(g.Items(key).Enabled, key & " is disabled")
-      Dim b As Drawing.Rectangle = g.Items(key).Bounds
-      GetType(Control).GetMethod("OnMouseClick", Flags).Invoke(bar, {New MouseEventArgs(MouseButtons.Left, 1, b.X + 2, b.Y + 2, 0)})
-      Return
-    Next
-    Throw New Exception("no visible item " & key)
-  End Sub
-
-  ''' <summary>Answers the next context menu shown: closes it and clicks the item pick finds.</summary>
-  Private Shared Sub Choose(ByVal menu As ContextMenu, ByVal pick As Func(Of MenuItem))
-    Dim t As New Timer With {.Interval = 50}
-    AddHandler t.Tick, Sub()
-                         Dim tracker As Object = GetType(Menu).GetField("tracker", Flags).GetValue(menu)
-                         If tracker Is Nothing OrElse Not CBool(tracker.GetType.GetField("active", Flags).GetValue(tracker)) Then Return
-                         t.Stop()
-                         tracker.GetType.GetMethod("Deactivate", Flags).Invoke(tracker, Nothing)
-                         pick().PerformClick()
-                       End Sub
-    t.Start()
-  End Sub
-
-  Private Shared Function Item(ByVal items As Menu.MenuItemCollection, ByVal text As String) As MenuItem
-    For Each m As MenuItem In items
-      If m.Text = text Then Return m
-    Next
-    Throw New Exception("no menu item " & text)
-  End Function
-
-  Private Shared Function View(ByVal grid As GridEX) As DataGridView
-    Return CType(grid.Controls(0), DataGridView)
-  End Function
-
   ''' <summary>Selects the grid rows whose object passes pick, as a click (and Ctrl+click) would.</summary>
   Private Shared Sub SelectRows(ByVal grid As GridEX, ByVal pick As Func(Of Object, Boolean))
-    Dim v As DataGridView = View(grid)
-    v.ClearSelection()
-    For Each r As DataGridViewRow In v.Rows
-      Dim o As Object = CType(r.Tag, GridEXRow).DataRow
-      If o IsNot Nothing AndAlso pick(o) Then r.Selected = True
-    Next
+    Drive.Pick(grid, pick)
     Assert.NotEqual(0, grid.SelectedItems.Count)
-  End Sub
-
-  ''' <summary>Types text into the cell of the selected row under the column with this key, then Enter.</summary>
-  Private Shared Sub EditCell(ByVal grid As GridEX, ByVal key As String, ByVal text As String)
-    Dim v As DataGridView = View(grid)
-    Dim row As DataGridViewRow = v.SelectedRows(0)
-    For i As Integer = 0 To v.Columns.Count - 1
-      If v.Columns(i).HeaderText = grid.RootTable.Columns(key).Caption Then
-        v.CurrentCell = row.Cells(i)
-        Assert.True(v.BeginEdit(True), key & " is read-only")
-        v.EditingControl.Text = text
-        v.EndEdit()
-        Return
-      End If
-    Next
-    Throw New Exception("no column " & key)
   End Sub
 
   ''' <summary>Types into a text box and leaves it: its binding writes the value, then LostFocus.</summary>
@@ -86,29 +25,6 @@ Public Class VendorInvoiceTests
       If l.Description = description Then Return l
     Next
     Return Nothing
-  End Function
-
-  Private Shared Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
-    c.GetType.GetMethod(name, Flags, Nothing, {e.GetType}, Nothing).Invoke(c, {e})
-  End Sub
-
-  ''' <summary>Expects the message box that starts with this text and answers OK.</summary>
-  Private Shared Sub ExpectMessage(ByVal text As String)
-    Ui.Answer("", DialogResult.OK, Sub(m) Assert.StartsWith(text, CStr(m.GetType.GetField("msgbox_text", Flags).GetValue(m))))
-  End Sub
-
-  ''' <summary>Presses F4 on the form and returns the problems the list shows.</summary>
-  Private Shared Function F4(ByVal f As Form) As String
-    Dim shown As String = Nothing
-    Ui.When(Of ErrorsDisplay)(Sub(d)
-                                shown = ""
-                                For Each r As Object In d.lbErrors.Items
-                                  shown &= d.lbErrors.GetItemText(r) & "|"
-                                Next
-                                d.btnClose.PerformClick()
-                              End Sub)
-    Raise(f, "OnKeyDown", New KeyEventArgs(Keys.F4))
-    Return shown
   End Function
 
   Private Shared Function Amount(ByVal f As EditVI) As Decimal
@@ -126,11 +42,10 @@ Public Class VendorInvoiceTests
   <Fact>
   Public Sub ReceiveLineItemsOnAPOAndOffAPO()
     Dim h As IEltaLio = Db.Host()
-    Ui.When(Of PartsManagement)(
+    InPartsManagement(h, 2,
       Sub(pm)
         ' Not on a PO: the vendor menu, preferred vendors for the Toyota.
         SelectRows(pm.gridLines, Function(o) CType(o, Lineitem).Description = "Bumper Reinforcement")
-        Choose(pm.cmenuLIReceive, Function() Item(Item(pm.cmenuLIReceive.MenuItems, "From a Preferred Vendor").MenuItems, "Valley Toyota Parts"))
         Ui.When(Of EditVI)(Sub(f)
                              Dim l As VILine = CType(f.gridLines.DataSource, VILines)(0)
                              Assert.Equal("New Vendor Invoice for Valley Toyota Parts", f.Text)
@@ -141,7 +56,7 @@ Public Class VendorInvoiceTests
                              Type(f.txtInvoiceNumber, "VT-9000")
                              f.btnOkay.PerformClick()
                            End Sub)
-        Click(pm.ebarMain, "Receive")
+        Choose(pm.ebarMain, "Receive", pm.cmenuLIReceive, "From a Preferred Vendor", "Valley Toyota Parts")
         ' On a PO: an invoice for the PO's vendor at once; Cancel undoes it.
         SelectRows(pm.gridLines, Function(o) CType(o, Lineitem).Description = "Trunk Emblem")
         Ui.When(Of EditVI)(Sub(f)
@@ -150,12 +65,11 @@ Public Class VendorInvoiceTests
                              Assert.Equal(36D, l.Cost)
                              f.btnCancel.PerformClick()
                            End Sub)
-        Click(pm.ebarMain, "Receive")
+        ClickItem(pm.ebarMain, "Receive")
         pm.optViewVIs.Checked = True
         Assert.Equal(2, pm.gridLines.RowCount)
         pm.btnOkay.PerformClick()
       End Sub)
-    Ui.Run(Sub() h.ShowPartsManagement(2, ""))
     Assert.Equal(2, CInt(Sql("SELECT COUNT(*) FROM Costing WHERE WOEntry = 2")))
     Assert.Equal(132D, CDec(Db.Scalar("SELECT L.Cost FROM CostingLines L JOIN Costing C ON C.CostingID = L.CostingID WHERE C.InvoiceNo = 'VT-9000'")))
   End Sub
@@ -163,7 +77,7 @@ Public Class VendorInvoiceTests
   <Fact>
   Public Sub ReceivePOLinesIntoAnInvoiceForThePOsVendor()
     Dim h As IEltaLio = Db.Host()
-    Ui.When(Of PartsManagement)(
+    InPartsManagement(h, 2,
       Sub(pm)
         pm.optViewPOs.Checked = True
         SelectRows(pm.gridLines, Function(o) TypeOf o Is POLine AndAlso CType(o, POLine).Description = "Trunk Emblem")
@@ -178,10 +92,9 @@ Public Class VendorInvoiceTests
                              Type(f.txtInvoiceNumber, "VT-9001")
                              f.btnOkay.PerformClick()
                            End Sub)
-        Click(pm.ebarMain, "ReceiveParts")
+        ClickItem(pm.ebarMain, "ReceiveParts")
         pm.btnOkay.PerformClick()
       End Sub)
-    Ui.Run(Sub() h.ShowPartsManagement(2, ""))
     Assert.Equal(5, CInt(Sql("SELECT POIndexNo FROM Costing WHERE InvoiceNo = 'VT-9001'")))
     Assert.Equal(36D, CDec(Sql("SELECT L.Cost FROM CostingLines L JOIN Costing C ON C.CostingID = L.CostingID WHERE C.InvoiceNo = 'VT-9001'")))
   End Sub
@@ -189,10 +102,9 @@ Public Class VendorInvoiceTests
   <Fact>
   Public Sub ABlankInvoiceForAChosenVendorIsKeptOnOkayAndDroppedOnCancel()
     Dim h As IEltaLio = Db.Host()
-    Ui.When(Of PartsManagement)(
+    InPartsManagement(h, 2,
       Sub(pm)
         pm.optViewVIs.Checked = True
-        Choose(pm.cmenuAddInvoice, Function() Item(pm.mitemAddVendor.MenuItems, "Metro Ford Parts"))
         Ui.When(Of EditVI)(Sub(f)
                              Assert.Equal("New Vendor Invoice for Metro Ford Parts", f.Text)
                              Assert.Equal(0, f.gridLines.RowCount)
@@ -200,17 +112,15 @@ Public Class VendorInvoiceTests
                              Type(f.txtInvoiceNumber, "MF-1")
                              f.btnOkay.PerformClick()
                            End Sub)
-        Click(pm.ebarMain, "AddVendorInvoice")
+        Choose(pm.ebarMain, "AddVendorInvoice", pm.mitemAddVendor, "Metro Ford Parts")
         Assert.Equal(2, pm.gridLines.RowCount)
         pm.optViewMiscs.Checked = True
-        Choose(pm.cmenuAddInvoice, Function() Item(pm.mitemAddVendor.MenuItems, "Ace Aftermarket Supply"))
         Ui.When(Of EditVI)(Sub(f) f.btnCancel.PerformClick())
-        Click(pm.ebarMain, "AddInvoice")
+        Choose(pm.ebarMain, "AddInvoice", pm.mitemAddVendor, "Ace Aftermarket Supply")
         pm.optViewVIs.Checked = True
         Assert.Equal(2, pm.gridLines.RowCount)
         pm.btnOkay.PerformClick()
       End Sub)
-    Ui.Run(Sub() h.ShowPartsManagement(2, ""))
     Assert.Equal(3, CInt(Sql("SELECT VendorID FROM Costing WHERE InvoiceNo = 'MF-1'")))
     Assert.Equal(25, CInt(Sql("SELECT ProfitPct FROM Costing WHERE InvoiceNo = 'MF-1'")))
     Assert.Equal(2, CInt(Sql("SELECT COUNT(*) FROM Costing WHERE WOEntry = 2")))
@@ -232,9 +142,9 @@ Public Class VendorInvoiceTests
         Assert.False(View(f.gridLines).BeginEdit(True))
         Assert.False(Enabled(f, "Return"))
         SelectRows(f.gridLines, Function(o) o Is l)
-        EditCell(f.gridLines, "List", "300")
-        EditCell(f.gridLines, "QtyReceived", "2")
-        EditCell(f.gridLines, "PartNumber", "52159-XX")
+        TypeIn(f.gridLines, "List", "300")
+        TypeIn(f.gridLines, "QtyReceived", "2")
+        TypeIn(f.gridLines, "PartNumber", "52159-XX")
         Assert.Equal(210D, l.Cost)
         Assert.Equal(420D + 182D, Amount(f))
         f.btnOkay.PerformClick()
@@ -261,7 +171,7 @@ Public Class VendorInvoiceTests
                                     SelectRows(a.gridLines, Function(o) CType(o, Lineitem).LineNumber > 2)
                                     a.btnAdd.PerformClick()
                                   End Sub)
-        Click(f.ebarMain, "AddLine")
+        ClickItem(f.ebarMain, "AddLine")
         Assert.Equal(36D, Line(vi, "Trunk Emblem").Cost)
         Assert.Equal(132D, Line(vi, "Bumper Reinforcement").Cost)
         ' "Backorder" in the code and "BackOrder" in the designer are one item.
@@ -269,7 +179,7 @@ Public Class VendorInvoiceTests
         Assert.False(Enabled(f, "BackOrder"))
         SelectRows(f.gridLines, Function(o) o Is Line(vi, "Trunk Emblem"))
         Assert.True(Enabled(f, "BackOrder"))
-        Click(f.ebarMain, "BackOrder")
+        ClickItem(f.ebarMain, "BackOrder")
         Assert.Null(Line(vi, "Trunk Emblem"))
         Ui.When(Of AddNewLineToVIPO)(Sub(a)
                                        Type(a.txtDescription, "Shop Rags")
@@ -278,16 +188,15 @@ Public Class VendorInvoiceTests
                                        Type(a.txtCost, "7.5")
                                        a.btnOkay.PerformClick()
                                      End Sub)
-        Click(f.ebarMain, "AddNewLine")
+        ClickItem(f.ebarMain, "AddNewLine")
         Dim rags As VILine = Line(vi, "Shop Rags")
         Assert.Equal(4 + 3 + 1, rags.LineNumber)
         Assert.Equal(7.5D, rags.Cost)
         SelectRows(f.gridLines, Function(o) o Is rags)
-        Choose(f.cmenuLIReturn, Function() Item(f.cmenuLIReturn.MenuItems, "Wrong Color"))
-        Click(f.ebarMain, "Return")
+        Choose(f.ebarMain, "Return", f.cmenuLIReturn, "Wrong Color")
         Assert.True(rags.IsReturned)
         SelectRows(f.gridLines, Function(o) o Is Line(vi, "Bumper Reinforcement"))
-        Raise(View(f.gridLines), "OnKeyDown", New KeyEventArgs(Keys.Delete))
+        Press(View(f.gridLines), Keys.Delete)
         Assert.Null(Line(vi, "Bumper Reinforcement"))
         f.btnOkay.PerformClick()
       End Sub)
@@ -314,15 +223,14 @@ Public Class VendorInvoiceTests
                                    Type(m.txtList, "25")
                                    m.btnOkay.PerformClick()
                                  End Sub)
-        Click(f.ebarMain, "AddOtherCost")
+        ClickItem(f.ebarMain, "AddOtherCost")
         Assert.Equal(2, f.gridMiscCosts.RowCount)
         Assert.Equal(455D + 12.5D + 20D, Amount(f))
         SelectRows(f.gridMiscCosts, Function(o) CType(o, OtherCost).Description = "Bumper Clips")
-        Click(f.ebarMain, "ConvertOther")
+        ClickItem(f.ebarMain, "ConvertOther")
         Assert.Equal(1, f.gridMiscCosts.RowCount)
         SelectRows(f.gridMiscCosts, Function(o) CType(o, OtherCost).Description = "Freight")
-        Choose(f.cmenuLIReturn, Function() f.mitemLIReturnDamaged)
-        Click(f.ebarMain, "ReturnOther")
+        Choose(f.ebarMain, "ReturnOther", f.mitemLIReturnDamaged)
         Assert.True(wo.OtherCosts(0).IsReturned)
         f.btnOkay.PerformClick()
       End Sub)
@@ -341,7 +249,7 @@ Public Class VendorInvoiceTests
       Sub(f)
         Dim vi As VendorInvoice = CType(f.gridLines.DataSource, VILines)(0).Parent
         SelectRows(f.gridLines, Function(o) o Is Line(vi, "Rear Bumper Cover"))
-        EditCell(f.gridLines, "List", "330")
+        TypeIn(f.gridLines, "List", "330")
         Ui.Answer("Generate Supplement", DialogResult.Yes)
         f.btnOkay.PerformClick()
       End Sub)
@@ -353,28 +261,26 @@ Public Class VendorInvoiceTests
   <Fact>
   Public Sub AnEmptyOrDuplicateInvoiceNumberIsRefusedAndF4ListsTheRule()
     Dim h As IEltaLio = Db.Host()
-    Ui.When(Of PartsManagement)(
+    InPartsManagement(h, 2,
       Sub(pm)
         pm.optViewVIs.Checked = True
-        Choose(pm.cmenuAddInvoice, Function() Item(pm.mitemAddVendor.MenuItems, "Valley Toyota Parts"))
         Ui.When(Of EditVI)(Sub(f)
                              Assert.False(Enabled(f, "AddLine"))
                              Assert.False(Enabled(f, "AddOtherCost"))
                              ExpectMessage("This Vendor Invoice is invalid.")
                              f.btnOkay.PerformClick()
-                             Assert.Contains("You must enter a value for Invoice Number", F4(f))
+                             Assert.Contains("You must enter a value for Invoice Number", String.Join("|", F4(f)))
                              Type(f.txtInvoiceNumber, "VT-5521")
                              Assert.True(Enabled(f, "AddLine"))
                              ExpectMessage("This Vendor Invoice is invalid.")
                              f.btnOkay.PerformClick()
-                             Assert.Contains("non-unique invoice number", F4(f))
+                             Assert.Contains("non-unique invoice number", String.Join("|", F4(f)))
                              f.btnCancel.PerformClick()
                            End Sub)
-        Click(pm.ebarMain, "AddVendorInvoice")
+        Choose(pm.ebarMain, "AddVendorInvoice", pm.mitemAddVendor, "Valley Toyota Parts")
         Assert.Equal(1, pm.gridLines.RowCount)
         pm.btnCancel.PerformClick()
       End Sub)
-    Ui.Run(Sub() h.ShowPartsManagement(2, ""))
   End Sub
 
 End Class

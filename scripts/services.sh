@@ -14,6 +14,8 @@ export MONO_CONFIG=/opt/eltalio-gdiplus/mono.config
 export ELTALIO_MAILDIR="$RUN/mail"
 export PATH="$ROOT/stubs/explorer:$PATH"
 mkdir -p "$RUN/data" "$RUN/mail/cur" "$RUN/mail/new" "$RUN/mail/tmp" "$RUN/logs"
+# The sample data's working folder (CompanyInfo.WorkingFolder), where Show Documents makes Documents/<WO number>.
+mkdir -p /tmp/eltalio-work
 
 wait_port() { for i in $(seq 1 150); do (exec 3<>/dev/tcp/127.0.0.1/$1) 2>/dev/null && return 0; sleep 0.2; done; echo "nothing listens on port $1" >&2; return 1; }
 

@@ -29,7 +29,7 @@ Public Class PurchaseOrderTests
   End Sub
 
   Private Shared Function PdfCount() As Integer
-    Return IO.Directory.GetFiles("/var/spool/cups-pdf/root", "*.pdf").Length
+    Return ReportTests.Pdfs().Length
   End Function
 
 #End Region

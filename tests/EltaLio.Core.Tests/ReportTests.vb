@@ -126,12 +126,11 @@ Public Class ReportTests
   ''' printer that holds marker; other helpers may print at the same time.
   ''' </summary>
   Friend Function Printed(ByVal act As Action, ByVal marker As String) As String
-    Dim dir As String = "/var/spool/cups-pdf/" & Environment.UserName
-    Dim before As New HashSet(Of String)(IO.Directory.GetFiles(dir))
+    Dim before As New HashSet(Of String)(Pdfs())
     Ui.Run(act)
     For i As Integer = 1 To 120
       Threading.Thread.Sleep(500)
-      For Each f As String In IO.Directory.GetFiles(dir, "*.pdf")
+      For Each f As String In Pdfs()
         If before.Contains(f) Then Continue For
         Dim p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", "-layout """ & f & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         Dim text As String = p.StandardOutput.ReadToEnd
@@ -140,6 +139,12 @@ Public Class ReportTests
       Next
     Next
     Throw New TimeoutException("no PDF with " & marker & " was printed")
+  End Function
+
+  ''' <summary>The PDFs on the PDF printer. cups-pdf makes the user's folder at the first print; before that there are none.</summary>
+  Friend Shared Function Pdfs() As String()
+    Dim dir As String = "/var/spool/cups-pdf/" & Environment.UserName
+    Return If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir, "*.pdf"), New String() {})
   End Function
 
 End Class

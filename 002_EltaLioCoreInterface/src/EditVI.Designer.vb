@@ -362,7 +362,7 @@ Partial Class EditVI
         '
         Me.lblVendor.Location = New System.Drawing.Point(12, 20)
         Me.lblVendor.Name = "lblVendor"
-        Me.lblVendor.Size = New System.Drawing.Size(404, 16)
+        Me.lblVendor.Size = New System.Drawing.Size(60, 16)
         Me.lblVendor.TabIndex = 0
         Me.lblVendor.Text = "Vendor:"
         '

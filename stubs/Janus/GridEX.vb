@@ -498,6 +498,16 @@ Namespace Janus.Windows.GridEX
             If mFilling = 0 Then CheckSelection()
         End Sub
 
+        ''' <summary>A cell shows what its bound object holds when the grid draws it.</summary>
+        Private Sub mGrid_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs) Handles mGrid.CellFormatting
+            If mFilling > 0 OrElse e.RowIndex < 0 Then Return
+            Dim r As GridEXRow = Nothing
+            Dim c As GridEXColumn = Target(e.RowIndex, e.ColumnIndex, r)
+            If c Is Nothing Then Return
+            e.Value = r.Table.CellText(r.DataRow, c)
+            e.FormattingApplied = True
+        End Sub
+
         Private Function Target(ByVal row As Integer, ByVal col As Integer, ByRef r As GridEXRow) As GridEXColumn
             If row < 0 OrElse col < 0 Then Return Nothing
             r = CType(mGrid.Rows(row).Tag, GridEXRow)

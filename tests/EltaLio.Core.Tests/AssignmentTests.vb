@@ -48,6 +48,8 @@ Public Class AssignmentTests
                                   Assert.Equal("{New Assignment} Body Labor Refinish Labor Mechanical Labor", String.Join(" ", From o As Collections.DictionaryEntry In f.lbAssignments.Items Select o.Key))
                                   Choose(f, "8", #6/3/2024#, "Refinish Labor", "{New Assignment}")
                                   f.btnAssign.PerformClick()
+                                  ' The grid draws the new rows with the task and date that Assign set after adding them.
+                                  Assert.Contains("|Refinish Labor 6/3/2024|", "|" & String.Join("|", From r As DataGridViewRow In View(f.gridAssignments).Rows Select r.Cells(0).FormattedValue & " " & r.Cells(2).FormattedValue) & "|")
                                   Assert.Equal("Body Labor Refinish Labor {Assignment}", String.Join(" ", Shown(f)))
                                   Assert.Equal(#6/3/2024#, CDate(Shown(f)(1).Assigned))
                                   ' Start and Due fill only the empty dates of the selected rows, Complete the one selected.

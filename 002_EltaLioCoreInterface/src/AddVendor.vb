@@ -436,10 +436,10 @@ Public Class AddVendor
 #Region "Private methods..."
 
     Private Sub cmdAddVendor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAddVendor.Click
-        ' Hide rather than Close keeps the form and its properties readable by the caller. A
-        ' dialog dismissed any other way leaves this False.
+        ' DialogResult rather than Close ends the dialog and keeps its properties readable by the
+        ' caller. A dialog dismissed any other way leaves this False.
         boolAddVendor = True
-        Me.Hide()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
 #End Region

@@ -83,7 +83,7 @@ Public Class QuickAddVendor
 
     Private Sub cmdAddVendor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAddVendor.Click
         boolAddVendor = True
-        Me.Hide()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub txtVendorName_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtVendorName.GotFocus

@@ -12,6 +12,8 @@ Module Program
         Console.Error.WriteLine("usage: Host UserID Password Database Server Method [arguments...]")
         Return 2
       End If
+      ' As a WinForms host does: a fault inside a window shows its message, and the user goes on.
+      AddHandler Application.ThreadException, Sub(sender, e) MessageBox.Show(e.Exception.Message)
       Dim host As IEltaLio = New VBExtender
       host.Login(args(0), args(1), args(2), args(3))
       Dim method As Reflection.MethodInfo = GetType(IEltaLio).GetMethod(args(4))

@@ -178,4 +178,30 @@ Public Class MiscCostVendorTests
     End Try
   End Sub
 
+  <Fact>
+  Public Sub AfterEitherVendorDialogPartsManagementStaysUsableAndOrdersFromTheNewVendor()
+    OnParts(Sub(f)
+              f.optViewPOs.Checked = True
+              Ui.When(Of QuickAddVendor)(Sub(q)
+                                          Type(q.txtVendorName, "Quick Parts Co")
+                                          Click(q.cmdAddVendor)
+                                        End Sub)
+              Choose(f.ebarMain, "AddVendor", f.QuickAddVendor)
+              Assert.True(f.Enabled)
+              Ui.When(Of AddVendor)(Sub(v)
+                                     Type(v.txtVendorName, "Full Parts Co", v.txtAddress1, "")
+                                     Click(v.cmdAddVendor)
+                                   End Sub)
+              Choose(f.ebarMain, "AddVendor", f.AddVendor)
+              Assert.True(f.Enabled)
+              f.optViewWOs.Checked = True
+              Pick(f.gridLines, Function(o) TypeOf o Is Lineitem AndAlso CType(o, Lineitem).LineNumber = 4)
+              Ui.When(Of EditPO)(Sub(e) e.btnOkay.PerformClick())
+              Choose(f.ebarMain, "Order", f.cmenuLIOrder, "From Any Vendor", "Quick Parts Co")
+              f.btnApply.PerformClick()
+            End Sub)
+    Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM PurchaseOrders P JOIN Profile V ON V.ProfileNumber = P.VendorID WHERE V.LastName = 'Quick Parts Co'")))
+    Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM Profile WHERE LastName = 'Full Parts Co' AND Type = 'Vendor'")))
+  End Sub
+
 End Class

@@ -167,6 +167,19 @@ Partial Public Class PartsManagement
                 Dim rep As New WOPartsPriceVariance(mWorkorder)
                 rep.Preview()
             Case "PartLabels"
+                ' Labels for the selected lines, or for every part of the work order when no line
+                ' is selected.
+                Dim rep As PartLabels
+                If gridLines.SelectedItems.Count > 0 Then
+                    Dim parts As New Collection
+                    For i As Integer = 0 To gridLines.SelectedItems.Count - 1
+                        parts.Add(gridLines.SelectedItems(i).GetRow.DataRow)
+                    Next
+                    rep = New PartLabels(mWorkorder, parts)
+                Else
+                    rep = New PartLabels(mWorkorder)
+                End If
+                rep.Preview()
             Case "ShowDocuments"
                 mWorkorder.ShowDocumentsFolder()
         End Select

@@ -109,6 +109,24 @@ Public Class ReportTests
     Assert.True(shown)
   End Sub
 
+  <Fact>
+  Public Sub PartLabelsPrintsOneLabelForEachSelectedLine()
+    Dim h As IEltaLio = Db.Host()
+    Ui.When(Of PartsManagement)(Sub(f)
+                                  Pick(f.gridLines, Function(o) TypeOf o Is Lineitem AndAlso {1, 4}.Contains(CInt(CType(o, Lineitem).LineNumber)))
+                                  Ui.When(Of frmPreview)(Sub(p)
+                                                           Click(p, "Print")
+                                                           Click(p, "Close")
+                                                         End Sub)
+                                  ClickItem(f.ebarMain, "PartLabels")
+                                  f.btnCancel.PerformClick()
+                                End Sub)
+    Dim text As String = Printed(Sub() h.ShowPartsManagement(2, ""), "Bumper Reinforcement")
+    Assert.Equal(1, text.Split(ChrW(12)).Length - 1)
+    Assert.Matches("WO: 1002 +Garcia, Maria +WO: 1002 +Garcia, Maria\s+2019 Toyota Camry +2019 Toyota Camry\s+" &
+                   "Line 1 +52159-06968 +Line 4 +52171-06040\s+Rear Bumper Cover +Bumper Reinforcement\s*$", text)
+  End Sub
+
   ''' <summary>Clicks the preview's toolbar button with this caption.</summary>
   Private Sub Click(ByVal c As Control, ByVal caption As String)
     For Each child As Control In c.Controls

@@ -105,6 +105,7 @@ Public Class AssignmentsForTech
 
             .DocumentName = "Workorder Assignments"
 
+            g.Dispose()
         End With
     End Sub
 
@@ -158,6 +159,7 @@ Public Class AssignmentsForTech
         ' The rule sits one heading line above the headings, at Area.Top + two event-font lines +
         ' 0.05.
         Utility.DrawSolidLine(y1, y2 - g.MeasureString("A", fnt).Height, e, Area)
+        fnt.Dispose()
 
         g = Nothing
 
@@ -177,7 +179,9 @@ Public Class AssignmentsForTech
             Dim format_left As StringFormat
             Dim g As Graphics = e.Graphics
 
-            brush = New Pen(e.ForeColor).Brush
+            Using pn As New Pen(e.ForeColor)
+                brush = pn.Brush
+            End Using
 
             format = New StringFormat
             format.Alignment = StringAlignment.Far
@@ -199,6 +203,7 @@ Public Class AssignmentsForTech
             ' Notes take the rest of the line. For example, with Area 7.5 wide, 7.5 - 6.2 = 1.3.
             Utility.DrawLeftFittedTextE(a.Notes, Area.Left + 6.2, Area.Top, Area.Right - 6.2 - Area.Left, Area.Height, e)
 
+            brush.Dispose()
             g = Nothing
             index = index + 1
             e.HasMoreRecords = True
@@ -299,6 +304,7 @@ Public Class Assignments
 
             .DocumentName = "Workorder Assignments"
 
+            g.Dispose()
         End With
     End Sub
 
@@ -357,7 +363,9 @@ Public Class Assignments
             Dim format_left As StringFormat
             Dim g As Graphics = e.Graphics
 
-            brush = New Pen(e.ForeColor).Brush
+            Using pn As New Pen(e.ForeColor)
+                brush = pn.Brush
+            End Using
 
             format = New StringFormat
             format.Alignment = StringAlignment.Far
@@ -376,6 +384,7 @@ Public Class Assignments
             Utility.DrawLeftFittedTextC(a.Completed, Area.Left + 5.25, Area.Top, 0.74, Area.Height, e)
             Utility.DrawLeftFittedTextE(a.Notes, Area.Left + 6.2, Area.Top, Area.Right - 6.2 - Area.Left, Area.Height, e)
 
+            brush.Dispose()
             g = Nothing
             index = index + 1
             e.HasMoreRecords = True
@@ -483,6 +492,7 @@ Public Class AssignmentForTechAll
 
             .DocumentName = "Workorder Assignments"
 
+            g.Dispose()
         End With
     End Sub
 
@@ -549,7 +559,9 @@ Public Class AssignmentForTechAll
             Dim WONumber As Integer
             Dim g As Graphics = e.Graphics
 
-            brush = New Pen(e.ForeColor).Brush
+            Using pn As New Pen(e.ForeColor)
+                brush = pn.Brush
+            End Using
 
             format = New StringFormat
             format.Alignment = StringAlignment.Far
@@ -572,6 +584,7 @@ Public Class AssignmentForTechAll
             Utility.DrawLeftFittedTextC(a.Completed, Area.Left + 5.25, Area.Top, 0.74, Area.Height, e)
             Utility.DrawLeftFittedTextE(a.Notes, Area.Left + 6.2, Area.Top, Area.Right - 6.2 - Area.Left, Area.Height, e)
 
+            brush.Dispose()
             g = Nothing
             index = index + 1
             e.HasMoreRecords = True

@@ -413,7 +413,7 @@ INSERT INTO dbo.EditNotes (EntryDate, Action, EditDescription) VALUES (GETDATE()
 END
 GO
 CREATE PROCEDURE dbo.getLaborTechFromTotals @WOID int, @GLCode varchar(10) AS BEGIN SET NOCOUNT ON;
-SELECT TOP 1 ISNULL(P.DisplayName, P.LastName) FROM dbo.Assignments A JOIN dbo.Profile P ON P.ProfileNumber = A.EmployeeID
+SELECT TOP 1 ISNULL(P.DisplayName, P.LastName) AS TechName FROM dbo.Assignments A JOIN dbo.Profile P ON P.ProfileNumber = A.EmployeeID
 WHERE A.WOID = @WOID AND A.Description = (SELECT GLDescription FROM dbo.GLCodes WHERE GLCode = @GLCode) ORDER BY A.AssignmentID;
 END
 GO

@@ -105,15 +105,18 @@ Public Class RWSReportInformation
 
         Dim dr As SafeDataReader = l_cn.GetReader(cm)
 
-        ' Each row read overwrites the name, so the last row wins. With no rows, TechName
-        ' stays empty.
-        While dr.Read
+        Try
+            ' Each row read overwrites the name, so the last row wins. With no rows, TechName
+            ' stays empty.
+            While dr.Read
 
-            mTechName = dr.GetString(TechName)
+                mTechName = dr.GetString("TechName")
 
-        End While
+            End While
 
-        l_cn.CloseReader(dr)
+        Finally
+            l_cn.CloseReader(dr)
+        End Try
 
 
     End Sub

@@ -142,7 +142,7 @@ Public Class RepairWorksheetTechForm
                Dim dblInternalNotesHeight As Single = 0
                ' Any non-zero length counts as true. Empty notes add no footer height.
                If mWO.InternalNotes.Length Then
-                   dblInternalNotesHeight = g.MeasureString(mWO.InternalNotes, .ReportFooterFont, .DefaultPageSettings.Bounds.Width).Height
+                   dblInternalNotesHeight = g.MeasureString(mWO.InternalNotes, .ReportFooterFont, New Drawing.SizeF(CSng((.DefaultPageSettings.Bounds.Width - .DefaultPageSettings.Margins.Left - .DefaultPageSettings.Margins.Right) / 100), Single.MaxValue)).Height
                End If
                ' Three text lines hold the summary bar, a blank line and the "Notes" label, with
                ' the measured notes below them.
@@ -150,6 +150,7 @@ Public Class RepairWorksheetTechForm
                .PageFooterHeight = 0
                .PageHeaderHeight = g.MeasureString("A", .PageHeaderFont).Height
                .DetailLineHeight = g.MeasureString("A", .DefaultFont).Height
+               g.Dispose()
 
                ' Margins are in hundredths of an inch, so 50 gives half an inch on each side.
                .DefaultPageSettings.Margins.Left = 50
@@ -180,6 +181,7 @@ Public Class RepairWorksheetTechForm
 		Utility.DrawLeftText("Insurance Company", fntBoldFont, Area.Right - 2.5, Area.Top + dblTotalHeight, e)
 
 		dblTotalHeight += dblLineHeight
+		fntFont.Dispose()
 		fntFont = New Drawing.Font(e.Font.FontFamily, 10, Drawing.FontStyle.Regular, Drawing.GraphicsUnit.Point)
 		With mWO
 			' Print out the customer information
@@ -189,10 +191,10 @@ Public Class RepairWorksheetTechForm
 			Utility.DrawLeftFittedTextC(.CustomerP1 & " " & .CustomerP2, fntFont, Area.Left, Area.Top + dblTotalHeight + dblLineHeight * 3, 2.5, dblLineHeight, e)
 		End With
 		With mWO.Vehicle
-			Utility.DrawLeftFittedTextC(.ServiceItemDescriptionL1 & " " & .Color, fntFont, Area.Left + 2.5, Area.Top + dblTotalHeight, Area.Right - 5, dblLineHeight, e)
-			Utility.DrawLeftFittedTextC("Paint Code: " & .PaintCode & " Trim Code: " & .TrimCode, fntFont, Area.Left + 2.5, Area.Top + dblTotalHeight + dblLineHeight, Area.Right - 5, dblLineHeight, e)
-			Utility.DrawLeftFittedTextC("VIN: " & .VIN, fntFont, Area.Left + 2.5, Area.Top + dblTotalHeight + dblLineHeight * 2, Area.Right - 5, dblLineHeight, e)
-			Utility.DrawLeftFittedTextC("Plate: " & .PlateState & "-" & .PlateNumber, fntFont, Area.Left + 2.5, Area.Top + dblTotalHeight + dblLineHeight * 3, Area.Right - 5, dblLineHeight, e)
+			Utility.DrawLeftFittedTextC(.ServiceItemDescriptionL1 & " " & .Color, fntFont, Area.Left + 2.5, Area.Top + dblTotalHeight, Area.Width - 5, dblLineHeight, e)
+			Utility.DrawLeftFittedTextC("Paint Code: " & .PaintCode & " Trim Code: " & .TrimCode, fntFont, Area.Left + 2.5, Area.Top + dblTotalHeight + dblLineHeight, Area.Width - 5, dblLineHeight, e)
+			Utility.DrawLeftFittedTextC("VIN: " & .VIN, fntFont, Area.Left + 2.5, Area.Top + dblTotalHeight + dblLineHeight * 2, Area.Width - 5, dblLineHeight, e)
+			Utility.DrawLeftFittedTextC("Plate: " & .PlateState & "-" & .PlateNumber, fntFont, Area.Left + 2.5, Area.Top + dblTotalHeight + dblLineHeight * 3, Area.Width - 5, dblLineHeight, e)
 		End With
 		With mWO
 			Utility.DrawLeftFittedTextC(.InsuranceL1, fntFont, Area.Right - 2.5, Area.Top + dblTotalHeight, 2.5, dblLineHeight, e)
@@ -200,6 +202,8 @@ Public Class RepairWorksheetTechForm
 			Utility.DrawLeftFittedTextC(.InsuranceL3, fntFont, Area.Right - 2.5, Area.Top + dblTotalHeight + dblLineHeight * 2, 2.5, dblLineHeight, e)
 			Utility.DrawLeftFittedTextC(.InsuranceP1 & " " & .InsuranceP2, fntFont, Area.Right - 2.5, Area.Top + dblTotalHeight + dblLineHeight * 3, 2.5, dblLineHeight, e)
 		End With
+		fntFont.Dispose()
+		fntBoldFont.Dispose()
 	End Sub
 
        ''' <summary>
@@ -239,7 +243,7 @@ Public Class RepairWorksheetTechForm
                            End If
                            dblLabor = .LineQty2
                    End Select
-                   Utility.DrawLeftText(strStatus, fntDetailFont, Area.Left, Area.Top, e)
+                   Utility.DrawCenterText(strStatus, fntDetailFont, Area.Right - 0.75, Area.Top, e)
 				Utility.DrawLeftText(.LineNumber.ToString, fntDetailFont, Area.Left + colLineNumber, Area.Top, e)
                    Utility.DrawLeftFittedTextC(.Operation, fntDetailFont, Area.Left + colOperation, Area.Top, 0.95, Area.Height, e)
                    ' Description runs up to the Part # column. For example, with the area from 0
@@ -258,6 +262,7 @@ Public Class RepairWorksheetTechForm
                ' the count.
                e.HasMoreRecords = True
            End If
+           fntBoldFont.Dispose()
        End Sub
 
 	Private Sub RepairWorksheetForm_ReportFooter(ByVal sender As Object, ByVal e As ReportPageEventArgs, ByVal Area As System.Drawing.RectangleF) Handles Me.ReportFooter
@@ -269,7 +274,7 @@ Public Class RepairWorksheetTechForm
 		' Total of hours gathered in SetupReport, in the same column as the per-line labor.
 		Utility.DrawRightText(Format(mHours, "0.00"), fntBoldFont, Area.Right + colLabor + 0.75, Area.Top, e)
 		Utility.DrawLeftText("Notes", fntBoldFont, Area.Left, Area.Top + dblLineHeight * 2, e)
-		Utility.DrawLeftFittedTextC(mWO.InternalNotes, Area.Left, Area.Top + dblLineHeight * 3, Area.Width, Area.Height - dblLineHeight, e)
+		Utility.DrawLeftFittedTextC(mWO.InternalNotes, Area.Left, Area.Top + dblLineHeight * 3, Area.Width, Area.Height - dblLineHeight * 3, e)
 	End Sub
        Private Sub RepairWorksheetForm_PageHeader(ByVal sender As Object, ByVal e As ReportPageEventArgs, ByVal Area As System.Drawing.RectangleF) Handles Me.PageHeader
            Dim dblLineHeight As Single = e.Graphics.MeasureString("A", e.Font).Height

@@ -29,6 +29,7 @@ Public Class ReportBase
         Else
             frm.ShowDialog(OwnerForm)
         End If
+        frm.Dispose()
     End Sub
 
     Protected Overridable Sub SetupReport()

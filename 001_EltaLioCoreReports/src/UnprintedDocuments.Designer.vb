@@ -35,8 +35,6 @@ Partial Public Class UnprintedDocuments
         '
         'btnSearch
         '
-        CType(Me.dtFrom, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.dtTo, System.ComponentModel.ISupportInitialize).EndInit()
         '
         'Label1
         '

@@ -32,9 +32,10 @@ Public Module Utility
         Dim g As Graphics = e.Graphics
         ' Fixed 10-point regular font that keeps only the family of e.Font. The text sits 0.5
         ' below Area.Top.
-        Dim myFont As New Font(e.Font.FontFamily, 10, FontStyle.Regular, GraphicsUnit.Point)
+        Using myFont As New Font(e.Font.FontFamily, 10, FontStyle.Regular, GraphicsUnit.Point)
 
-        DrawCenterText(s, myFont, (Area.Width / 2) + Area.Left, Area.Top + 0.5F, e)
+            DrawCenterText(s, myFont, (Area.Width / 2) + Area.Left, Area.Top + 0.5F, e)
+        End Using
 
     End Sub
 
@@ -122,6 +123,8 @@ Public Module Utility
         End If
         CurrentTop += LineHeight
 
+        CompanyFont.Dispose()
+        AddressFont.Dispose()
         Return (CurrentTop)
 
     End Function
@@ -155,6 +158,7 @@ Public Module Utility
         Dim myPen As New Pen(e.ForeColor, LineWidth)
 
         e.Graphics.DrawLine(myPen, Area.Left, Area.Top + offset, Area.Left + Area.Width, Area.Top + offset)
+        myPen.Dispose()
 
     End Sub
 
@@ -185,6 +189,8 @@ Public Module Utility
         ' The pen is centered on the rectangle's edges, so a border of width w reaches w/2
         ' outside Area.
         e.Graphics.DrawRectangle(BorderPen, Area.Left, Area.Top, Area.Width, Area.Height)
+        BorderPen.Dispose()
+        FillPen.Dispose()
 
 
     End Sub
@@ -205,9 +211,11 @@ Public Module Utility
     ''' </summary>
     Public Sub DrawLeftText(ByVal s As String, ByVal left As Single, ByVal top As Single, ByVal e As ReportPageEventArgs)
 
-        Dim format As New StringFormat
-
-        DrawString(s, e.Font, New Pen(e.ForeColor).Brush, left, top, format, e)
+        Using format As New StringFormat
+            Using myBrush As New SolidBrush(e.ForeColor)
+                DrawString(s, e.Font, myBrush, left, top, format, e)
+            End Using
+        End Using
 
 
     End Sub

@@ -147,6 +147,7 @@ Public Class WOPartsPriceVariance
             .PageFooterHeight = g.MeasureString("A", .DefaultFont).Height
             .PageHeaderHeight = g.MeasureString("A", .PageHeaderFont).Height + 0.1F
             .DetailLineHeight = g.MeasureString("A", .DefaultFont).Height
+            g.Dispose()
 
             ' MARGINS
             .DefaultPageSettings.Margins.Left = 50
@@ -164,7 +165,8 @@ Public Class WOPartsPriceVariance
         ' reports no more records, so an empty list prints no detail lines.
         If index <= Me.colLines.Count Then
             With e.Graphics
-                Dim br As System.Drawing.Brush = (New System.Drawing.Pen(e.ForeColor)).Brush
+                Dim pn As New System.Drawing.Pen(e.ForeColor)
+                Dim br As System.Drawing.Brush = pn.Brush
 
                 Dim centerFormat As New StringFormat
                 centerFormat.Alignment = StringAlignment.Far
@@ -221,6 +223,8 @@ Public Class WOPartsPriceVariance
 
                         Utility.DrawRightText(Format(lnitem.ExtendedList, "0.00"), Area.Right + Me.colDiff, Area.Top, e)
                 End Select
+                br.Dispose()
+                pn.Dispose()
             End With
             index += 1
             e.HasMoreRecords = True
@@ -240,7 +244,8 @@ Public Class WOPartsPriceVariance
         Utility.DrawReportHeader(ReportInfo.CompanyName, DocumentName, e, Area)
         Utility.DrawReportSubHeader(LanguageService.GetString("WOPartsPriceVariance_SortedByLineNumber"), e, Area)
 
-        Dim br As System.Drawing.Brush = (New System.Drawing.Pen(e.ForeColor)).Brush
+        Dim pn As New System.Drawing.Pen(e.ForeColor)
+        Dim br As System.Drawing.Brush = pn.Brush
         Dim linestart As Single
         Dim centerFormat As StringFormat
         Dim boldFont As New Font(e.Font.FontFamily, 10, FontStyle.Bold, GraphicsUnit.Point)
@@ -262,12 +267,17 @@ Public Class WOPartsPriceVariance
 
             linestart += .MeasureString("A", boldFont).Height
             ' The same variable now holds a regular font for the value row under the captions.
+            Dim oldFont As Font = boldFont
             boldFont = New Font(boldFont.FontFamily, 10, FontStyle.Regular, GraphicsUnit.Point)
+            oldFont.Dispose()
 
             .DrawString(mWO.Number.ToString, boldFont, br, Area.Left, linestart)
             .DrawString(mWO.CustomerL1, boldFont, br, Area.Left + 0.5!, linestart)
             .DrawString(mWO.Vehicle.ServiceItemDescriptionL1, boldFont, br, Area.Left + 3.5!, linestart)
             .DrawString(Format(mWO.GrandTotal, "C"), boldFont, br, Area.Width + Area.Left, linestart, centerFormat)
+            boldFont.Dispose()
+            br.Dispose()
+            pn.Dispose()
 
         End With
     End Sub

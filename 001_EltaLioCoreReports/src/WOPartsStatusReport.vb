@@ -151,6 +151,7 @@ Public Class WOPartsStatusReport
         Me.PageHeaderHeight = g.MeasureString("A", Me.PageHeaderFont).Height + 0.1F
 
         Me.DetailLineHeight = g.MeasureString("A", Me.DefaultFont).Height
+        g.Dispose()
 
         ' Page margins are in hundredths of an inch, so 50 is half an inch on each side.
         Me.DefaultPageSettings.Margins.Left = 50
@@ -187,7 +188,8 @@ Public Class WOPartsStatusReport
 
     Private Sub DrawLineItem(ByVal Line As Lineitem, ByVal e As ReportPageEventArgs, ByVal Area As RectangleF)
         With e.Graphics
-            Dim LinePen As Brush = (New Pen(e.ForeColor)).Brush
+            Dim LinePenSource As New Pen(e.ForeColor)
+            Dim LinePen As Brush = LinePenSource.Brush
 
             Dim ColFormatR As New StringFormat
             ColFormatR.Alignment = StringAlignment.Far
@@ -214,6 +216,11 @@ Public Class WOPartsStatusReport
             ' the current culture.
             Utility.DrawRightText(Format(Line.LineQty1, "0.00"), Area.Left + Area.Width + colQty, Area.Top, e)
             Utility.DrawRightText(Format(Line.LineAmount1, "C"), Area.Left + Area.Width + colAmount, Area.Top, e)
+
+            LinePen.Dispose()
+            LinePenSource.Dispose()
+            ColFormatR.Dispose()
+            ColFormatC.Dispose()
 
         End With
     End Sub
@@ -314,6 +321,9 @@ Public Class WOPartsStatusReport
             Utility.DrawLeftFittedTextC(mWorkorder.Vehicle.VIN, TextFont, Area.Left + 4.0!, SubHeading1Top, 2.0!, SubHeading1Top, e)
             Utility.DrawLeftFittedTextC(mWorkorder.Vehicle.Color, TextFont, Area.Left + 6.0!, SubHeading1Top, 1.0!, SubHeading1Top, e)
             .DrawString(Format(mWorkorder.GrandTotal, "C"), TextFont, LinePen, Area.Width + Area.Left + 0.0!, SubHeading1Top, ColFormatR)
+
+            TextFont.Dispose()
+            HeaderFont.Dispose()
 
         End With
     End Sub
@@ -442,7 +452,7 @@ Public Class WOPartsStatusReport
                 Case Stages.Returned
                     .DrawString(CStr(mcolReturned.Count) & " " & LanguageService.GetString("WOPartsStatusReport_ReturnedParts"), e.Font, LinePen, Area.Left + 0.25!, Area.Top)
 
-                    e.HasMoreRecords = (mcolReturned.Count <> 0)
+                    e.HasMoreRecords = False
 
                 Case Else
                     e.HasMoreRecords = False

@@ -153,6 +153,7 @@ Public Class AddVendor
         End Get
         Set(ByVal Value As String)
             _emailAddress = Value
+            txtEmailAddress.Text = Value
         End Set
     End Property
 
@@ -234,7 +235,12 @@ Public Class AddVendor
     Private Sub txtInvoicesDueIn_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtInvoicesDueIn.LostFocus
         ' A blank box counts as 0. Parsing goes through Int16, so only whole numbers from -32768
         ' to 32767 are accepted.
-        _invoiceDueDays = Convert.ToInt16(IIf(txtInvoicesDueIn.Text.Length > 0, txtInvoicesDueIn.Text, 0))
+        Dim days As Short
+        If txtInvoicesDueIn.Text.Length = 0 Then
+            _invoiceDueDays = 0
+        ElseIf Int16.TryParse(txtInvoicesDueIn.Text, days) Then
+            _invoiceDueDays = days
+        End If
     End Sub
 
     Private Sub txtPhone_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPhone.LostFocus
@@ -266,13 +272,23 @@ Public Class AddVendor
     End Sub
 
     Private Sub txtPOsDueIn_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPOsDueIn.LostFocus
-        _poDueDays = Convert.ToInt16(IIf(txtPOsDueIn.Text.Length > 0, txtPOsDueIn.Text, 0))
+        Dim days As Short
+        If txtPOsDueIn.Text.Length = 0 Then
+            _poDueDays = 0
+        ElseIf Int16.TryParse(txtPOsDueIn.Text, days) Then
+            _poDueDays = days
+        End If
     End Sub
 
     Private Sub txtProfitPercent_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtProfitPercent.LostFocus
         ' A blank box counts as 0. The field keeps full precision while the box shows one decimal,
         ' so "12.34" is stored as 12.34 but displayed as "12.3".
-        _profitPercentage = Convert.ToDecimal(IIf(txtProfitPercent.Text.Length > 0, txtProfitPercent.Text, 0))
+        Dim percent As Decimal
+        If txtProfitPercent.Text.Length = 0 Then
+            _profitPercentage = 0
+        ElseIf Decimal.TryParse(txtProfitPercent.Text, percent) Then
+            _profitPercentage = percent
+        End If
         txtProfitPercent.Text = String.Format("{0:#0.0}", _profitPercentage)
         Application.DoEvents()
     End Sub
@@ -406,7 +422,7 @@ Public Class AddVendor
             ' The connection is a form field reused on every validation. It has to be closed here,
             ' or the next Open on it throws.
             If _checkExistingVendorConn.State = ConnectionState.Open Then
-                reader.Close()
+                If reader IsNot Nothing Then reader.Close()
                 _checkExistingVendorConn.Close()
             End If
         End Try

@@ -284,8 +284,9 @@ Partial Public Class AutoFocus_Setup
 
     Private Sub mnuUserSecurity_ModifyUser_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuUserSecurity_ModifyUser.Click
         Dim _usersSecurity As New Users_Security(False)
-        ' Same precondition as the double-click handler: with no list item selected, this menu
-        ' item throws.
+        ' Unlike the double-click handler, this menu item does nothing when no list item is
+        ' selected.
+        If lsvSetup_Security_Users.SelectedItems.Count = 0 Then Exit Sub
         _usersSecurity = CType(Users(CShort(lsvSetup_Security_Users.SelectedItems(0).Tag)), Users_Security)
         With _usersSecurity
             .ServerName = _serverName

@@ -68,7 +68,7 @@ Partial Public Class EditVI
             Me.gridMiscCosts.DataSource = mVI.Parent.OtherCosts
 
             ' Shows only the other costs whose InvoiceNumber equals this invoice's number at bind
-            ' time.
+            ' time. It is set again after an other cost is added.
             Dim filterOtherCosts As New Janus.Windows.GridEX.GridEXFilterCondition(gridMiscCosts.RootTable.Columns("InvoiceNumber"), Janus.Windows.GridEX.ConditionOperator.Equal, mVI.Number)
             gridMiscCosts.CurrentTable.FilterCondition = filterOtherCosts
             gridMiscCosts.Refresh()
@@ -179,6 +179,7 @@ Partial Public Class EditVI
     End Sub
 
     Private Sub gridMiscCosts_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridMiscCosts.DoubleClick
+        If Me.gridMiscCosts.SelectedItems.Count = 0 Then Exit Sub
         Dim frm As New EditMiscCost
         mVI.Parent.BeginEdit()
 
@@ -333,6 +334,7 @@ Partial Public Class EditVI
                 Else
                     mVI.Parent.ApplyEdit()
                 End If
+                gridMiscCosts.CurrentTable.FilterCondition = New Janus.Windows.GridEX.GridEXFilterCondition(gridMiscCosts.RootTable.Columns("InvoiceNumber"), Janus.Windows.GridEX.ConditionOperator.Equal, mVI.Number)
                 Me.gridMiscCosts.Refresh()
                 Utility.BindField(Me.lblInvoiceAmt, mVI, "GrandTotal")
 
@@ -364,10 +366,12 @@ Partial Public Class EditVI
 
 
             Case "ReturnOther"
+                If Me.gridMiscCosts.SelectedItems.Count = 0 Then Exit Select
                 boolOther = True
                 Me.cmenuLIReturn.Show(Me.ebarMain, New System.Drawing.Point(e.Item.Bounds.Left + 2, e.Item.Bounds.Bottom))
 
             Case "ConvertOther"
+                If Me.gridMiscCosts.SelectedItems.Count = 0 Then Exit Select
                 Dim OtherCost As OtherCost = Me.gridMiscCosts.SelectedItems(0).GetRow.DataRow
                 ' The other cost becomes a new invoice line, numbered the same way as Add New Line
                 ' and using its List for the last two amounts. It is then removed from the

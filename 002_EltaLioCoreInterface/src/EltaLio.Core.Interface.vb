@@ -148,10 +148,11 @@ Public Class FormProvider
             info = New FormInfo
         End If
 
-        info.AreEventsWired = value
-        ' This records KeyPreview before AttachEvents forces it to True. Every call records it
-        ' again.
-        info.KeyPreview = frm.KeyPreview
+        If Not info.AreEventsWired Then
+            ' This records KeyPreview before AttachEvents forces it to True, only while the
+            ' handler is not attached.
+            info.KeyPreview = frm.KeyPreview
+        End If
 
         If Not m_Extendees.ContainsKey(frm) Then
             m_Extendees(frm) = info
@@ -197,10 +198,10 @@ Public Class FormProvider
             info = New FormInfo
         End If
 
-        ' SetExtendControl sets AreEventsWired before calling this, so the handler is added on
-        ' each Set with True.
-        If info.AreEventsWired = True Then
+        ' The handler is added only when it is not attached yet.
+        If info.AreEventsWired = False Then
             AddHandler frm.KeyDown, AddressOf Me.Form_KeyDown
+            info.AreEventsWired = True
             ' KeyPreview makes the form see KeyDown before the focused control, so F4 works from
             ' any field.
             frm.KeyPreview = True

@@ -160,7 +160,7 @@ Public Class GridProvider
 
         ' AttachEvents only adds the handler when this flag is already true, so the flag has to be
         ' set first.
-        info.AreEventsWired = value
+        If value Then info.AreEventsWired = True
 
         ' An existing entry was changed in place above, so only a new one needs storing.
         If Not m_Extendees.ContainsKey(grid) Then
@@ -272,6 +272,7 @@ Public Class GridProvider
 
         If info.AreEventsWired Then
 
+            RemoveHandler grid.MouseUp, AddressOf Me.GridMouseUp
             AddHandler grid.MouseUp, AddressOf Me.GridMouseUp
 
         End If
@@ -332,7 +333,7 @@ Public Class GridProvider
         ' handler to the new document.
         Me.grdPrint = New Janus.Windows.GridEX.GridEXPrintDocument
 
-        ' The title is the ReportName captured by the last right click on any extended grid.
+        ' The title is the ReportName of the grid being printed.
         grdPrint.DocumentName = m_strReportName
         grdPrint.PageHeaderCenter = m_strReportName
         grdPrint.ExpandFarColumn = False
@@ -357,6 +358,7 @@ Public Class GridProvider
         Dim objForm As System.Windows.Forms.Form
         objForm = GetParentForm(grid)
         If dlgPrint.ShowDialog(objForm) = DialogResult.OK Then
+            m_strReportName = GetReportName(grid)
             ConfigurePrintSettings()
             ' The dialog's choices are copied across because ConfigurePrintSettings has just
             ' replaced the document.
@@ -372,11 +374,13 @@ Public Class GridProvider
     Public Sub Preview(ByVal grid As Janus.Windows.GridEX.GridEX)
         Dim frmPreview As New EltaLio.Core.Reports.frmPreview
 
+        m_strReportName = GetReportName(grid)
         ConfigurePrintSettings()
         grdPrint.GridEX = grid
         frmPreview.Document = grdPrint
         ' The preview is modal, so the document stays bound to this grid while it is open.
         frmPreview.ShowDialog()
+        frmPreview.Dispose()
     End Sub
 
 #End Region
@@ -482,6 +486,7 @@ Public Class GridProvider
         grdPrint.GridEX = grid
         frmPreview.Document = grdPrint
         frmPreview.ShowDialog()
+        frmPreview.Dispose()
 
     End Sub
 

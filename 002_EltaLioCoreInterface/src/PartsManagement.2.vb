@@ -529,7 +529,12 @@ Partial Public Class PartsManagement
             Select Case MessageBox.Show("Do you want to save your changes before closing?", "Save Changes", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                 Case DialogResult.Yes
                     ' A failed save throws here, and the form does not close.
-                    mWorkorder = mWorkorder.Save()
+                    If mWorkorder.IsValid Then
+                        mWorkorder = mWorkorder.Save()
+                    Else
+                        MessageBox.Show("This Work Order is invalid. Please check your entries and try again. Press F4 to see a list of problems with the form.")
+                        e.Cancel = True
+                    End If
                 Case DialogResult.No
                 Case DialogResult.Cancel
                     ' Keeps the form open with its unsaved changes.

@@ -117,6 +117,7 @@ Partial Public Class PartsManagement
                     Else
                         mWorkorder.CancelEdit()
                     End If
+                    evido.Dispose()
                     RefreshValues()
                     Me.Cursor = Cursors.Default
                 Else
@@ -269,6 +270,7 @@ Partial Public Class PartsManagement
         Else
             mWorkorder.CancelEdit()
         End If
+        edit.Dispose()
         RefreshValues()
 
     End Sub
@@ -319,6 +321,7 @@ Partial Public Class PartsManagement
         Else
             mWorkorder.CancelEdit()
         End If
+        edit.Dispose()
         RefreshValues()
     End Sub
 
@@ -369,9 +372,9 @@ Partial Public Class PartsManagement
         If edit.DialogResult = DialogResult.OK Then
             mWorkorder.ApplyEdit()
         Else
-            On Error Resume Next
             mWorkorder.CancelEdit()
         End If
+        edit.Dispose()
         RefreshValues()
     End Sub
 
@@ -422,6 +425,7 @@ Partial Public Class PartsManagement
         Else
             mWorkorder.CancelEdit()
         End If
+        edit.Dispose()
         RefreshValues()
     End Sub
 
@@ -439,6 +443,7 @@ Partial Public Class PartsManagement
         Else
             mWorkorder.CancelEdit()
         End If
+        edit.Dispose()
         RefreshValues()
 
     End Sub

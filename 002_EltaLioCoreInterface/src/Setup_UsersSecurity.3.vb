@@ -49,9 +49,8 @@ Partial Public Class Setup_UsersSecurity
             Case "Modify" : lblName += "Modify"
             Case "Delete" : lblName += "Delete"
             Case Else
-                ' Any menu text other than the four names flips all four markers of the area. Each
-                ' flips on its own, so a mix of shown and hidden markers stays mixed, only
-                ' inverted.
+                ' Any menu text other than the four names shows all four markers of the area,
+                ' whatever each one showed before.
                 Dim subControlName As String = lblName
                 For i As Integer = 1 To 4
                     Select Case i
@@ -63,7 +62,7 @@ Partial Public Class Setup_UsersSecurity
                     ' TabPages(1) is the second tab, since the index is zero-based. Only controls
                     ' placed directly on that page are found.
                     selectedLabel = getControlFromName(tbUserSecurity_Priveleges.TabPages(1), subControlName)
-                    If selectedLabel.Visible = False Then selectedLabel.Visible = True Else selectedLabel.Visible = False
+                    selectedLabel.Visible = True
                 Next : Exit Sub
         End Select
 

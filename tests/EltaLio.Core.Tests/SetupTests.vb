@@ -152,7 +152,7 @@ Public Class SetupTests
               MenuOn(f, f.lblPriveleges_WIP, f.mnuPriveleges_Print)
               Assert.Equal("WIP_Delete WIP_Modify WIP_View", Markers(f, "WIP"))
               MenuOn(f, f.lblPriveleges_WIP, f.mnuPriveleges_SelectAll)
-              Assert.Equal("WIP_Print", Markers(f, "WIP"))
+              Assert.Equal("WIP_Delete WIP_Modify WIP_Print WIP_View", Markers(f, "WIP"))
               Click(f.lblPriveleges_Administrator)
               Assert.Equal("Administrator", Markers(f))
               Assert.False(f.lblPriveleges_Scheduling.Enabled OrElse f.lblPriveleges_WIP.Enabled)

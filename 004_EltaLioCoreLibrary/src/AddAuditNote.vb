@@ -40,6 +40,7 @@ Public Class AddAuditNote
     Try
       dataConnection.ExecuteSQL(cmdStatement)
     Catch ex As Exception
+      Throw
     End Try
 
 

@@ -32,12 +32,15 @@ Public Class AssignmentList
     cmdStatement.CommandType = CommandType.StoredProcedure
     cmdStatement.Parameters.Add("@Type", "Assignment")
     Dim dr As SafeDataReader = dataConnection.GetReader(cmdStatement)
-    Add("{New Assignment}", "{Assignment}")
-    Do While dr.Read
-      Add(dr.GetString("Description"), dr.GetString("Description"))
-    Loop
-    ' close the data connection
-    dataConnection.CloseReader(dr)
+    Try
+      Add("{New Assignment}", "{Assignment}")
+      Do While dr.Read
+        Add(dr.GetString("Description"), dr.GetString("Description"))
+      Loop
+    Finally
+      ' close the data connection
+      dataConnection.CloseReader(dr)
+    End Try
   End Sub
 
 #End Region

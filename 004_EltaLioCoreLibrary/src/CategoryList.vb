@@ -32,12 +32,15 @@ Public Class CategoryList
     cmdStatement.CommandType = CommandType.StoredProcedure
     cmdStatement.Parameters.Add("@Type", "Category")
     Dim dr As SafeDataReader = dataConnection.GetReader(cmdStatement)
-    Do While dr.Read
-      Add(dr.GetString("Description"), dr.GetString("Description"))
-    Loop
-    Add("", "")
-    ' close the data connection
-    dataConnection.CloseReader(dr)
+    Try
+      Do While dr.Read
+        Add(dr.GetString("Description"), dr.GetString("Description"))
+      Loop
+      Add("", "")
+    Finally
+      ' close the data connection
+      dataConnection.CloseReader(dr)
+    End Try
   End Sub
 
 #End Region

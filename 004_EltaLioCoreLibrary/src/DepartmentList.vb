@@ -31,11 +31,14 @@ Public Class DepartmentList
     cmdStatement = New SqlCommand("dbo.getDepartments")
     cmdStatement.CommandType = CommandType.StoredProcedure
     Dim dr As SafeDataReader = dataConnection.GetReader(cmdStatement)
-    Do While dr.Read
-      Add(dr.GetString("Description"), dr.GetInt32("Sequence").ToString)
-    Loop
-    ' close the data connection
-    dataConnection.CloseReader(dr)
+    Try
+      Do While dr.Read
+        Add(dr.GetString("Description"), dr.GetInt32("Sequence").ToString)
+      Loop
+    Finally
+      ' close the data connection
+      dataConnection.CloseReader(dr)
+    End Try
   End Sub
 
 #End Region

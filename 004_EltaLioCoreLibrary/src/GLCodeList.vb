@@ -49,6 +49,7 @@ Public Class GLCodeList
     cmdStatement = New SqlCommand("dbo.getGLCodeList")
     cmdStatement.CommandType = CommandType.StoredProcedure
     Dim dr As SafeDataReader = dataConnection.GetReader(cmdStatement)
+    Try
     Do While dr.Read
       Dim addItem As Boolean = False
       With dr
@@ -71,8 +72,10 @@ Public Class GLCodeList
       End With
     Loop
 
+    Finally
     ' close the data connection
     dataConnection.CloseReader(dr)
+    End Try
 
   End Sub
 

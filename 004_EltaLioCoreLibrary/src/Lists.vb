@@ -750,6 +750,9 @@ Public Class CompanyInfo
             mGenerateSupplement = sdrCompanyInfo.GetBoolean("GenerateSupplement")
         End While
 
+        ' close the reader and connection
+        cnDB.CloseReader(sdrCompanyInfo)
+
     End Sub
 
 #End Region

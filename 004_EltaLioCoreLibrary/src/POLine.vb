@@ -282,7 +282,7 @@ Imports EltaLio.Core.DataAccess
         Get
             If mParent.Parent.Lineitems.ContainsPartNumber(PartNumber, Description) Then
                 Dim mLineI As Lineitem = mParent.Parent.Lineitems(mParent.Parent.Lineitems.IndexOfPartNumber(PartNumber, Description))
-                Return mLineI.LineEach1 * mLineI.AdjPct1Mult
+                Return mLineI.LineEach1
             End If
 
             Return 0.0

@@ -77,9 +77,9 @@ Imports EltaLio.Core.DataAccess
     End Function
 
     Public Overloads Function Equals(ByVal obj As PreferredVendor) As Boolean
-        ' ToString and GetHashCode build the same text, such as "12 FORD", so this compares vendor
-        ' ID and make.
-        Return ToString.GetHashCode = obj.GetHashCode
+        ' ToString builds text such as "12 FORD", so comparing that text compares vendor ID and
+        ' make.
+        Return String.Equals(ToString, obj.ToString)
     End Function
 
     Public Overrides Function GetHashCode() As Integer

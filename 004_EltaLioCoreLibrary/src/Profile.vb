@@ -560,6 +560,7 @@ Public Class Profile
       Return mProfileEA
     End Get
     Set(ByVal Value As String)
+      If mProfileEA = Value Then Return
       mProfileEA = Value
       MarkDirty()
     End Set
@@ -945,6 +946,7 @@ Public Class Profile
 
     Dim dplocation As New Connection(False)
     Dim cmdProc As New SqlCommand("dbo.deleteProfile")
+    cmdProc.CommandType = CommandType.StoredProcedure
     cmdProc.Parameters.Add( _
       "@ProfileNumber", crit.ProfileNumber)
     dplocation.ExecuteSQL(cmdProc)

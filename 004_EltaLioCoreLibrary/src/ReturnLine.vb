@@ -296,9 +296,11 @@ Public Class ReturnLine
 
     Public Overloads Function Equals(ByVal obj As ReturnLine) As Boolean
 
-        ' Two lines are equal when those three values give the same hash; unsaved lines all have
+        ' Two lines are equal when ID, description and part number each match; unsaved lines all have
         ' ID 0.
-        Return (Me.GetHashCode = obj.GetHashCode)
+        Return (Not (obj Is Nothing) AndAlso mID = obj.mID _
+            AndAlso String.Equals(Me.Description, obj.Description) _
+            AndAlso String.Equals(Me.PartNumber, obj.PartNumber))
 
     End Function
 

@@ -53,7 +53,7 @@ Friend Module RuleMethods
   <BrokenRules.Description("{0} does not have a valid value.")> _
   Public Function ValueIsDateOrEmpty(ByVal Target As Object, ByVal e As BrokenRules.RuleArgs) As Boolean
 
-    Dim content As String = CallByName(Target, e.PropertyName, CallType.Get).ToString
+    Dim content As String = Convert.ToString(CallByName(Target, e.PropertyName, CallType.Get))
 
     ' An empty value passes; any other text must parse as a date.
     If content <> "" Then

@@ -88,7 +88,13 @@ Public Class BusinessPrincipal
     End Try
 
     ' get identity
-    mIdentity = BusinessIdentity.LoadIdentity(Username, Password, Server, Database)
+    Try
+      mIdentity = BusinessIdentity.LoadIdentity(Username, Password, Server, Database)
+    Catch
+      ' restore the previous principal on this thread
+      Thread.CurrentPrincipal = oldPrincipal
+      Throw
+    End Try
 
   End Sub
 

@@ -9,9 +9,12 @@ Friend Module Utility
     Dim Path As String = ""
 
     Reader = DB.GetReader("SELECT WorkingFolder FROM CompanyInfo")
-    ' The column value is converted to text; the reader is closed before the path is returned.
-    Path = Reader("WorkingFolder").ToString
-    DB.CloseReader(Reader)
+    Try
+      ' The column value is converted to text; the reader is closed before the path is returned.
+      Path = Reader("WorkingFolder").ToString
+    Finally
+      DB.CloseReader(Reader)
+    End Try
 
     Return Path
 

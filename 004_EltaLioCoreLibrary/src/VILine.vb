@@ -268,7 +268,7 @@ Public Class VILine
 			If mParent.Parent.Lineitems.ContainsPartNumber(PartNumber, Description) Then
 				Return mParent.Parent.Lineitems(mParent.Parent.Lineitems.IndexOfPartNumber(PartNumber, Description)).LineAmount1
 			End If
-			Return 0
+			Return mLIAmount
 		End Get
 	End Property
 	Public ReadOnly Property AdjustmentPercent() As Decimal

@@ -55,4 +55,18 @@ Public Class DatabaseTests
            End Sub)
   End Sub
 
+  <Fact>
+  Public Sub AnInvoiceLineWithoutALineItemKeepsItsAmountWhenSaved()
+    Db.Host()
+    Db.Scalar("INSERT INTO CostingLines (CostingID, WOID, LineNumber, Description, PartNumber, GLCode, QtyReceived, Cost, List, LIAmount, LineNotes) VALUES (3, 2, 9, 'Touch-up Paint', 'TP-1', 'PA', 1, 8, 10, 12.5, '')")
+    Ui.Run(Sub()
+             Dim wo As Workorder = Workorder.GetWorkorder(2)
+             For Each l As VILine In wo.VendorInvoices(0).Lines
+               If l.PartNumber = "TP-1" Then l.Notes = "Edited by test"
+             Next
+             wo.Save()
+           End Sub)
+    Assert.Equal(12.5D, CDec(Db.Scalar("SELECT LIAmount FROM CostingLines WHERE PartNumber = 'TP-1' AND LineNotes LIKE 'Edited by test'")))
+  End Sub
+
 End Class

@@ -318,11 +318,13 @@ Public Class Vehicle
         End Sub
     End Class
     ''' <summary>
-    ''' RunLocal keeps creation in the calling process. It only copies the work order's WOID.
+    ''' RunLocal keeps creation in the calling process. It keeps the work order as the parent and
+    ''' copies its WOID.
     ''' </summary>
     <RunLocal()> _
     Protected Overrides Sub DataPortal_Create(ByVal Criteria As Object)
         Dim mCriteria As Criteria = CType(Criteria, Criteria)
+        mParent = mCriteria.Parent
         mWOID = mCriteria.Parent.WOID
     End Sub
     Private Sub Fetch(ByVal dr As SafeDataReader)

@@ -194,11 +194,12 @@ Public Class VendorInvoice
         If Me.Vendor Is Nothing Then Return False
         Dim objCount As ValueExists = _
             ValueExists.GetValueExists("SELECT COUNT(InvoiceNo) FROM Costing WHERE InvoiceNo = '" & _
-                    Replace(Me.Number, "'", "''") & "' AND VendorID = " & Me.Vendor.VendorID)
-        ' A saved invoice's own row is already in Costing, so only a count above 1 is a duplicate.
+                    Replace(Me.Number, "'", "''") & "' AND VendorID = " & Me.Vendor.VendorID & _
+                    " AND CostingID <> " & mCostingID)
+        ' A saved invoice's own row is excluded by CostingID, so any other match is a duplicate.
         ' A new invoice has no row yet, so any match is one.
         If Not Me.IsNew Then
-            blnIsValid = objCount.Count > 1
+            blnIsValid = objCount.Count > 0
         Else
             blnIsValid = objCount.Exists
         End If
@@ -299,11 +300,12 @@ Public Class VendorInvoice
         End If
     End Function
     Public Overloads Function Equals(ByVal obj As VendorInvoice) As Boolean
-        Return Me.GetHashCode.Equals(obj.GetHashCode)
+        Return Me.mCostingID = obj.mCostingID AndAlso Me.mVendorID = obj.mVendorID AndAlso _
+            Me.mInvoiceNo = obj.mInvoiceNo AndAlso Me.mPOIndexNo = obj.mPOIndexNo
     End Function
     Public Overrides Function GetHashCode() As Integer
         ' Fields are joined as text before hashing. CostingID 12, VendorID 3, InvoiceNo "A1" and
-        ' POIndexNo 0 hash the string "123A10". Equals compares these hashes, so it follows edits
+        ' POIndexNo 0 hash the string "123A10". Equals compares these fields, so it follows edits
         ' to the invoice number.
         Return (Me.mCostingID & Me.mVendorID & Me.mInvoiceNo & Me.mPOIndexNo).GetHashCode
     End Function

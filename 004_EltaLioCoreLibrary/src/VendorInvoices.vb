@@ -54,6 +54,7 @@ Public Class VendorInvoices
         End Select
       Next
     End If
+    Return System.ComponentModel.TypeDescriptor.GetProperties(GetType(VendorInvoice))
   End Function
 
   Public Function GetListName(ByVal listAccessors() As System.ComponentModel.PropertyDescriptor) As String Implements System.ComponentModel.ITypedList.GetListName

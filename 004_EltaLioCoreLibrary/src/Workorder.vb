@@ -482,7 +482,7 @@ Imports System.IO
         Get
             Return MyBase.IsValid _
                     AndAlso mLineitems.IsValid _
-                    AndAlso mVehicle.IsValid _
+                    AndAlso (mVehicle Is Nothing OrElse mVehicle.IsValid) _
                     AndAlso mVendorInvoices.IsValid _
                     AndAlso mPurchaseOrders.IsValid _
                     AndAlso mReturnLines.IsValid _
@@ -493,7 +493,7 @@ Imports System.IO
         Get
             Return MyBase.IsDirty _
                     OrElse mLineitems.IsDirty _
-                    OrElse mVehicle.IsDirty _
+                    OrElse (mVehicle IsNot Nothing AndAlso mVehicle.IsDirty) _
                     OrElse mVendorInvoices.IsDirty _
                     OrElse mPurchaseOrders.IsDirty _
                     OrElse mReturnLines.IsDirty _
@@ -525,13 +525,13 @@ Imports System.IO
 #Region " Equals method and GetHashCode "
 
     Public Overloads Function Equals(ByVal obj As Workorder) As Boolean
-        Return Me.WOID.ToString & Me.Number.ToString = obj.WOID.ToString & obj.Number.ToString
+        Return Me.WOID = obj.WOID AndAlso Me.Number = obj.Number
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        ' This hashes the same string that Equals compares, so orders that compare equal also hash
-        ' alike.
-        Dim str As String = Me.WOID.ToString & Me.Number.ToString
+        ' This hashes the same two values that Equals compares, so orders that compare equal also
+        ' hash alike.
+        Dim str As String = Me.WOID.ToString & "|" & Me.Number.ToString
         Return str.GetHashCode
     End Function
 
@@ -746,6 +746,8 @@ Imports System.IO
         Dim returnsCm As New SqlCommand("UPDATE [Returns]" & _
                     " SET [Returns].CostingID =" & _
                     " (SELECT C.CostingID FROM Costing C WHERE [Returns].VendorInvoice = C.InvoiceNo" & _
+                    " AND [Returns].VendorID = C.VendorID AND C.WOEntry = @WOEntry)" & _
+                    " WHERE EXISTS (SELECT 1 FROM Costing C WHERE [Returns].VendorInvoice = C.InvoiceNo" & _
                     " AND [Returns].VendorID = C.VendorID AND C.WOEntry = @WOEntry)")
         returnsCm.Parameters.Add("@WOEntry", mWOID)
         db.ExecuteSQL(returnsCm)

@@ -53,6 +53,8 @@ Public Class DatabaseTests
                Assert.NotEqual(gone, li.ID)
              Next
            End Sub)
+    ' Work order 2's return stays tied to its invoice.
+    Assert.Equal(3, CInt(Db.Scalar("SELECT CostingID FROM [Returns] WHERE WOEntryNumber = 2")))
   End Sub
 
   <Fact>

@@ -167,7 +167,7 @@ Public Class Connection
     Try
       mCN.Open()
       dr = cm.ExecuteReader()
-    Catch ex As SqlException
+    Catch ex As Exception
       mCN.Close()
       Throw ex
     Finally

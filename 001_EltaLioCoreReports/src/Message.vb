@@ -39,16 +39,17 @@ Public Class Message
                 ' The company reply address is the default sender; the user's own address replaces
                 ' it when one is found.
                 Mail.From = ROInfo.ReplyAddress
+                Dim cnn As DataAccess.Connection = Nothing
+                Dim rdr As CSLA.Data.SafeDataReader = Nothing
                 Try
-                    Dim cnn As New DataAccess.Connection(False)
-                    Dim rdr As CSLA.Data.SafeDataReader = cnn.GetReader("SELECT TOP 1 Email FROM Users WHERE UserID = '" _
+                    cnn = New DataAccess.Connection(False)
+                    rdr = cnn.GetReader("SELECT TOP 1 Email FROM Users WHERE UserID = '" _
                                                                         & Replace(CStr(DataAccess.Connection.UserID), "'", "''") & "'")
                     Dim strEmail As String
                     ' Only the last row read is kept; TOP 1 allows at most one.
                     While rdr.Read
                         strEmail = rdr.GetString("Email")
                     End While
-                    cnn.CloseReader(rdr)
                     If strEmail.Length > 0 Then
                         Mail.From = strEmail
                     End If
@@ -56,6 +57,8 @@ Public Class Message
                     ' Any failure while looking up the user's address, including no matching row,
                     ' falls back to the company reply address.
                     Mail.From = ROInfo.ReplyAddress
+                Finally
+                    If rdr IsNot Nothing Then cnn.CloseReader(rdr)
                 End Try
                 ' The company reply address always receives a blind copy.
                 Mail.Bcc = ROInfo.ReplyAddress

@@ -334,79 +334,85 @@ Public Class ROReportInformation
         ' value.
         Dim dr As SafeDataReader = l_cn.GetReader("SELECT TOP 1 * FROM CompanyInfo")
 
-        While dr.Read
+        Try
+            While dr.Read
 
 
-            With dr
+                With dr
 
-                mName = .GetString("CompanyName")
-                mMailAdd1 = .GetString("MailAdd1")
-                mMailAdd2 = .GetString("MailAdd2")
-                mMailCity = .GetString("MailCity")
-                mMailState = .GetString("MailState")
-                mMailZip = .GetString("MailZip")
+                    mName = .GetString("CompanyName")
+                    mMailAdd1 = .GetString("MailAdd1")
+                    mMailAdd2 = .GetString("MailAdd2")
+                    mMailCity = .GetString("MailCity")
+                    mMailState = .GetString("MailState")
+                    mMailZip = .GetString("MailZip")
 
-                mPhyAdd1 = .GetString("PhyAdd1")
-                mPhyAdd2 = .GetString("PhyAdd2")
-                mPhyCity = .GetString("PhyCity")
-                mPhyState = .GetString("PhyState")
-                mPhyZip = .GetString("PhyZip")
+                    mPhyAdd1 = .GetString("PhyAdd1")
+                    mPhyAdd2 = .GetString("PhyAdd2")
+                    mPhyCity = .GetString("PhyCity")
+                    mPhyState = .GetString("PhyState")
+                    mPhyZip = .GetString("PhyZip")
 
-                mFedTaxID = .GetString("FedTaxID")
-                mStateTaxID = .GetString("StateTaxID")
-                mPhoneNumb = .GetString("PhoneNumb")
-                mFaxNumb = .GetString("FaxNumb")
-                mDisclaim = .GetString("Disclaim")
-                mAcctSystem = .GetString("AcctSystem")
-                ' BMPct and PMPct are read as stored. No scaling is applied here.
-                mBMPct = .GetDouble("BMPct")
-                mPMPct = .GetDouble("PMPct")
-                mUseRO = .GetBoolean("UseRO")
-                mStartingWONumber = .GetInt32("StartingWONumber")
+                    mFedTaxID = .GetString("FedTaxID")
+                    mStateTaxID = .GetString("StateTaxID")
+                    mPhoneNumb = .GetString("PhoneNumb")
+                    mFaxNumb = .GetString("FaxNumb")
+                    mDisclaim = .GetString("Disclaim")
+                    mAcctSystem = .GetString("AcctSystem")
+                    ' BMPct and PMPct are read as stored. No scaling is applied here.
+                    mBMPct = .GetDouble("BMPct")
+                    mPMPct = .GetDouble("PMPct")
+                    mUseRO = .GetBoolean("UseRO")
+                    mStartingWONumber = .GetInt32("StartingWONumber")
 
-                mCombineEstimates = .GetBoolean("CombineEstimates")
-                mShowWhatsNew = .GetBoolean("ShowWhatsNew")
-                mAnyGLCode = .GetBoolean("AnyGLCode")
-                mUseResponsibility = .GetBoolean("UseResponsibility")
-                mSMTPServer = .GetString("SMTPServer")
-                mReplyAddress = .GetString("ReplyAddress")
+                    mCombineEstimates = .GetBoolean("CombineEstimates")
+                    mShowWhatsNew = .GetBoolean("ShowWhatsNew")
+                    mAnyGLCode = .GetBoolean("AnyGLCode")
+                    mUseResponsibility = .GetBoolean("UseResponsibility")
+                    mSMTPServer = .GetString("SMTPServer")
+                    mReplyAddress = .GetString("ReplyAddress")
 
 
 
-            End With
+                End With
 
-        End While
+            End While
 
-        ' The first reader is closed before the notes query opens another one on the same
-        ' connection.
-        l_cn.CloseReader(dr)
+        Finally
+            ' The first reader is closed before the notes query opens another one on the same
+            ' connection.
+            l_cn.CloseReader(dr)
+        End Try
 
         ' AcctNumber picks which disclaimer a note fills: 1 estimate, 2 work order, 3 invoice,
         ' 4 PODisclaimer. Any other number is ignored. A disclaimer with no row keeps its
         ' initial value, and when two rows share a number the later row read wins.
         dr = l_cn.GetReader("SELECT * FROM [Notes] WHERE Process = 'CompanyInfo'")
 
-        While dr.Read
+        Try
+            While dr.Read
 
-            Select Case CInt(dr("AcctNumber"))
+                Select Case CInt(dr("AcctNumber"))
 
-                Case 1
-                    mEstDisclaim = dr.GetString("Notes")
+                    Case 1
+                        mEstDisclaim = dr.GetString("Notes")
 
-                Case 2
-                    mWODisclaim = dr.GetString("Notes")
+                    Case 2
+                        mWODisclaim = dr.GetString("Notes")
 
-                Case 3
-                    mInvDisclaim = dr.GetString("Notes")
+                    Case 3
+                        mInvDisclaim = dr.GetString("Notes")
 
-                Case 4
-                    mPODisclaim = dr.GetString("Notes")
+                    Case 4
+                        mPODisclaim = dr.GetString("Notes")
 
-            End Select
+                End Select
 
-        End While
+            End While
 
-        l_cn.CloseReader(dr)
+        Finally
+            l_cn.CloseReader(dr)
+        End Try
 
 
     End Sub

@@ -20,10 +20,11 @@ Public Class AddPreferredVendors
         ' The outer reader stays open during each nested query, so that query needs its own
         ' connection.
         Dim myNestedConn As New DataAccess.Connection(False)
+        Dim rdr As CSLA.Data.SafeDataReader = Nothing
         Try
             ' Sorting by VendorName keeps a vendor's rows together, so the name-change test adds
             ' one node per vendor.
-            Dim rdr As CSLA.Data.SafeDataReader = mySingleConn.GetReader("SELECT PreferredVendor.VehicleMake, PreferredVendor.VendorID, " & _
+            rdr = mySingleConn.GetReader("SELECT PreferredVendor.VehicleMake, PreferredVendor.VendorID, " & _
                           "(SELECT LastName FROM Profile WHERE Profile.ProfileNumber = PreferredVendor.VendorId) AS VendorName FROM PreferredVendor " & _
                           "ORDER BY VendorName")
             Dim vendorName As String
@@ -35,18 +36,22 @@ Public Class AddPreferredVendors
                         Dim vendorID As Integer = .GetValue("VendorID")
                         parentNode.Tag = vendorID
                         Dim rdr2 As CSLA.Data.SafeDataReader = myNestedConn.GetReader("SELECT VehicleMake FROM PreferredVendor WHERE VendorID = " & vendorID)
-                        While rdr2.Read
-                            If StrComp(.GetString("VendorName").ToString, vendorName) <> 0 Then Exit While
-                            tvn = parentNode.Nodes.Add(rdr2.GetString("VehicleMake").ToString)
-                            tvn.ImageIndex = 1
-                        End While
-                        myNestedConn.CloseReader(rdr2)
+                        Try
+                            While rdr2.Read
+                                If StrComp(.GetString("VendorName").ToString, vendorName) <> 0 Then Exit While
+                                tvn = parentNode.Nodes.Add(rdr2.GetString("VehicleMake").ToString)
+                                tvn.ImageIndex = 1
+                            End While
+                        Finally
+                            myNestedConn.CloseReader(rdr2)
+                        End Try
                     End If
                 End While
             End With
-            mySingleConn.CloseReader(rdr)
         Catch ex As Exception
             Throw ex
+        Finally
+            If rdr IsNot Nothing Then mySingleConn.CloseReader(rdr)
         End Try
     End Sub
 
@@ -54,6 +59,7 @@ Public Class AddPreferredVendors
         Dim tvn As TreeNode
         Dim myConn As New DataAccess.Connection(False)
         Dim TreeNodeString As String = Nothing
+        Dim rdr As CSLA.Data.SafeDataReader = Nothing
         Try
             Dim CurrentNode As TreeNode = e.Node
             For Each tvn In CurrentNode.Nodes
@@ -62,7 +68,6 @@ Public Class AddPreferredVendors
             Next
             ' Drops the trailing ", " so "'FORD', 'KIA', " becomes "'FORD', 'KIA'".
             TreeNodeString = Microsoft.VisualBasic.Left(TreeNodeString, Len(TreeNodeString) - 2)
-            Dim rdr As CSLA.Data.SafeDataReader
             rdr = myConn.GetReader("SELECT DISTINCT Make FROM Vehicle WHERE LTRIM(Make)<>'' AND Make NOT IN (" & TreeNodeString & ") ORDER BY Make")
             lvwListVehicleMake.Items.Clear()
             While rdr.Read
@@ -72,6 +77,8 @@ Public Class AddPreferredVendors
 
         Catch ex As Exception
             Throw ex
+        Finally
+            If rdr IsNot Nothing Then myConn.CloseReader(rdr)
         End Try
     End Sub
 

@@ -269,12 +269,15 @@ Public Class PreferredVendors
         ' Open Connection
         _sdrAssignments = cnDB.GetReader(cmdSQL)
 
-        While _sdrAssignments.Read
-            List.Add(PreferredVendor.GetPreferredVendor(Me, _sdrAssignments))
-        End While
+        Try
+            While _sdrAssignments.Read
+                List.Add(PreferredVendor.GetPreferredVendor(Me, _sdrAssignments))
+            End While
 
-        ' close the reader and connection
-        cnDB.CloseReader(_sdrAssignments)
+        Finally
+            ' close the reader and connection
+            cnDB.CloseReader(_sdrAssignments)
+        End Try
 
     End Sub
 
@@ -621,13 +624,16 @@ Public Class FileLocation
         ' Open Connection
         sdrCompanyInfo = cnDB.GetReader("SELECT FileLocation FROM FileLocations WHERE FileType = ?", _Crit.FileType)
 
-        ' If several rows share a FileType, the last one read wins.
-        While sdrCompanyInfo.Read
-            mFileLocation = sdrCompanyInfo.GetString("FileLocation")
-        End While
+        Try
+            ' If several rows share a FileType, the last one read wins.
+            While sdrCompanyInfo.Read
+                mFileLocation = sdrCompanyInfo.GetString("FileLocation")
+            End While
 
-        ' close the reader and connection
-        cnDB.CloseReader(sdrCompanyInfo)
+        Finally
+            ' close the reader and connection
+            cnDB.CloseReader(sdrCompanyInfo)
+        End Try
 
         ' A missing row or an empty stored location falls back to the database path.
         If mFileLocation = "" Then
@@ -742,16 +748,19 @@ Public Class CompanyInfo
         ' Open Connection
         sdrCompanyInfo = cnDB.GetReader("SELECT CompanyName, Locked, GenerateSupplement FROM CompanyInfo")
 
-        ' Every row is read, so the last row's values remain. With no rows, the defaults stay: an
-        ' empty name, an empty date and False.
-        While sdrCompanyInfo.Read
-            mCompanyName = sdrCompanyInfo.GetString("CompanyName")
-            mLocked = sdrCompanyInfo.GetSmartDate("Locked")
-            mGenerateSupplement = sdrCompanyInfo.GetBoolean("GenerateSupplement")
-        End While
+        Try
+            ' Every row is read, so the last row's values remain. With no rows, the defaults stay: an
+            ' empty name, an empty date and False.
+            While sdrCompanyInfo.Read
+                mCompanyName = sdrCompanyInfo.GetString("CompanyName")
+                mLocked = sdrCompanyInfo.GetSmartDate("Locked")
+                mGenerateSupplement = sdrCompanyInfo.GetBoolean("GenerateSupplement")
+            End While
 
-        ' close the reader and connection
-        cnDB.CloseReader(sdrCompanyInfo)
+        Finally
+            ' close the reader and connection
+            cnDB.CloseReader(sdrCompanyInfo)
+        End Try
 
     End Sub
 
@@ -937,15 +946,18 @@ Public Class StatusList
         ' Open Connection
         sdrStatus = cnDB.GetReader(cmdSQL)
 
-        While sdrStatus.Read
-            ' The description serves as both key and value.
-            Add(sdrStatus.GetString("Description"), sdrStatus.GetString("Description"))
-        End While
+        Try
+            While sdrStatus.Read
+                ' The description serves as both key and value.
+                Add(sdrStatus.GetString("Description"), sdrStatus.GetString("Description"))
+            End While
 
-        ' The list always ends with one empty name/value pair, even when no statuses are returned.
-        Add("", "")
+            ' The list always ends with one empty name/value pair, even when no statuses are returned.
+            Add("", "")
 
-        cnDB.CloseReader(sdrStatus)
+        Finally
+            cnDB.CloseReader(sdrStatus)
+        End Try
 
     End Sub
 
@@ -1021,14 +1033,17 @@ Public Class ProgressList
         ' Open Connection
         sdrProgress = cnDB.GetReader(cmdSQL)
 
-        While sdrProgress.Read
-            Add(sdrProgress.GetString("Description"), sdrProgress.GetString("Description"))
-        End While
+        Try
+            While sdrProgress.Read
+                Add(sdrProgress.GetString("Description"), sdrProgress.GetString("Description"))
+            End While
 
-        ' The list always ends with one empty name/value pair, even when no progress values are
-        ' returned.
-        Add("", "")
-        cnDB.CloseReader(sdrProgress)
+            ' The list always ends with one empty name/value pair, even when no progress values are
+            ' returned.
+            Add("", "")
+        Finally
+            cnDB.CloseReader(sdrProgress)
+        End Try
 
     End Sub
 
@@ -1106,21 +1121,24 @@ Public Class ProfileList
 
         ' Open Connection
         sdrCustomers = cnDB.GetReader(cmdSQL)
-        While sdrCustomers.Read
-            Select Case _Crit.Type
-                Case "Employee"
-                    If Left(sdrCustomers.GetString("LastName"), 1) <> "@" Then
-                        ' Employees are listed as "LastName, FirstName", with the profile number
-                        ' as the value.
-                        Add(sdrCustomers.GetString("LastName") & ", " & sdrCustomers.GetString("FirstName"), sdrCustomers.GetInt32("ProfileNumber").ToString)
-                    End If
-                Case Else
-                    ' Other types show the last name alone, with the profile number as the value.
-                    Add(sdrCustomers.GetString("LastName"), sdrCustomers.GetInt32("ProfileNumber").ToString)
-            End Select
-        End While
+        Try
+            While sdrCustomers.Read
+                Select Case _Crit.Type
+                    Case "Employee"
+                        If Left(sdrCustomers.GetString("LastName"), 1) <> "@" Then
+                            ' Employees are listed as "LastName, FirstName", with the profile number
+                            ' as the value.
+                            Add(sdrCustomers.GetString("LastName") & ", " & sdrCustomers.GetString("FirstName"), sdrCustomers.GetInt32("ProfileNumber").ToString)
+                        End If
+                    Case Else
+                        ' Other types show the last name alone, with the profile number as the value.
+                        Add(sdrCustomers.GetString("LastName"), sdrCustomers.GetInt32("ProfileNumber").ToString)
+                End Select
+            End While
 
-        cnDB.CloseReader(sdrCustomers)
+        Finally
+            cnDB.CloseReader(sdrCustomers)
+        End Try
 
     End Sub
 
@@ -1200,12 +1218,15 @@ Public Class PreferredVendorList
         ' Open Connection
         sdrCustomers = cnDB.GetReader("SELECT PV.VendorID, P.LastName FROM PreferredVendor PV, Profile P WHERE PV.VehicleMake = ? AND PV.VendorID = P.ProfileNumber ORDER BY P.LastName", _Crit.Make)
 
-        While sdrCustomers.Read
-            ' The vendor name is upper-cased for display, and the vendor ID is the value.
-            Add(sdrCustomers.GetString("LastName").ToUpper, sdrCustomers.GetInt32("VendorID").ToString)
-        End While
+        Try
+            While sdrCustomers.Read
+                ' The vendor name is upper-cased for display, and the vendor ID is the value.
+                Add(sdrCustomers.GetString("LastName").ToUpper, sdrCustomers.GetInt32("VendorID").ToString)
+            End While
 
-        cnDB.CloseReader(sdrCustomers)
+        Finally
+            cnDB.CloseReader(sdrCustomers)
+        End Try
 
     End Sub
 
@@ -1277,13 +1298,16 @@ Public Class GLCodes
         ' Open Connection
         Dim sdrGLCodes As SafeDataReader = cnDB.GetReader(cmdSQL)
 
-        While sdrGLCodes.Read
-            With sdrGLCodes
-                Add(.GetString("GLCode"), .GetString("GLDescription"))
-            End With
-        End While
+        Try
+            While sdrGLCodes.Read
+                With sdrGLCodes
+                    Add(.GetString("GLCode"), .GetString("GLDescription"))
+                End With
+            End While
 
-        cnDB.CloseReader(sdrGLCodes)
+        Finally
+            cnDB.CloseReader(sdrGLCodes)
+        End Try
 
     End Sub
 

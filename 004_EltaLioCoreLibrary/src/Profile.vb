@@ -757,65 +757,68 @@ Public Class Profile
       "@ProfileNumber", crit.ProfileNumber)
     Dim dr As SafeDataReader = _
       dplocation.GetReader(cmdProc)
-    'initialize fields with dr
-    While dr.Read
-      ' If getProfile returns no row, every field keeps its blank default and VendorID stays 0,
-      ' but MarkOld below still runs. If it returns several rows, the last row's values are the
-      ' ones kept.
-      With dr
-        ' The number comes from the criteria, not from a column, so it is set only when at least
-        ' one row is read.
-        mProfileNumber = crit.ProfileNumber
-        mLastName = .GetString("LastName")
-        mFirstName = .GetString("FirstName")
-        mContact1 = .GetString("Contact1")
-        mContact2 = .GetString("Contact2")
-        mContact3 = .GetString("Contact3")
-        mTitle1 = .GetString("Title1")
-        mTitle2 = .GetString("Title2")
-        mTitle3 = .GetString("Title3")
-        mCategory = .GetString("Category")
-        mType = .GetString("Type")
-        mAdd1L1 = .GetString("Add1L1")
-        mAdd1L2 = .GetString("Add1L2")
-        mAdd1City = .GetString("Add1City")
-        mAdd1State = .GetString("Add1State")
-        mAdd1Zip = .GetString("Add1Zip")
-        mAdd2L1 = .GetString("Add2L1")
-        mAdd2L2 = .GetString("Add2L2")
-        mAdd2City = .GetString("Add2City")
-        mAdd2State = .GetString("Add2State")
-        mAdd2Zip = .GetString("Add2Zip")
-        mPhonNum1 = .GetString("PhonNum1")
-        mPhonNum2 = .GetString("PhonNum2")
-        mPhonNum3 = .GetString("PhonNum3")
-        mPhonNum4 = .GetString("PhonNum4")
-        mPhonNum5 = .GetString("PhonNum5")
-        mPhonNum6 = .GetString("PhonNum6")
-        mPhonNot1 = .GetString("PhonNot1")
-        mPhonNot2 = .GetString("PhonNot2")
-        mPhonNot3 = .GetString("PhonNot3")
-        mPhonNot4 = .GetString("PhonNot4")
-        mPhonNot5 = .GetString("PhonNot5")
-        mPhonNot6 = .GetString("PhonNot6")
-        mGLDiscountLevel = .GetInt32("GLDiscountLevel")
-        mEmpRate = .GetDecimal("EmpRate")
-        mPhonExt1 = .GetString("PhonExt1")
-        mPhonExt2 = .GetString("PhonExt2")
-        mPhonExt3 = .GetString("PhonExt3")
-        mPhonExt4 = .GetString("PhonExt4")
-        mPhonExt5 = .GetString("PhonExt5")
-        mPhonExt6 = .GetString("PhonExt6")
-        mProfileEA = .GetString("ProfileEA")
-        mDisplayName = .GetString("DisplayName")
-        mPIN = .GetString("PIN")
-        mTerms = .GetString("Terms")
-        mDueDays = .GetInt32("DueDays")
-        mDaysTillLate = .GetInt32("DaysTillLate")
-        mExported = .GetSmartDate("Exported")
-      End With
-    End While
-    dplocation.CloseReader(dr)
+    Try
+      'initialize fields with dr
+      While dr.Read
+        ' If getProfile returns no row, every field keeps its blank default and VendorID stays 0,
+        ' but MarkOld below still runs. If it returns several rows, the last row's values are the
+        ' ones kept.
+        With dr
+          ' The number comes from the criteria, not from a column, so it is set only when at least
+          ' one row is read.
+          mProfileNumber = crit.ProfileNumber
+          mLastName = .GetString("LastName")
+          mFirstName = .GetString("FirstName")
+          mContact1 = .GetString("Contact1")
+          mContact2 = .GetString("Contact2")
+          mContact3 = .GetString("Contact3")
+          mTitle1 = .GetString("Title1")
+          mTitle2 = .GetString("Title2")
+          mTitle3 = .GetString("Title3")
+          mCategory = .GetString("Category")
+          mType = .GetString("Type")
+          mAdd1L1 = .GetString("Add1L1")
+          mAdd1L2 = .GetString("Add1L2")
+          mAdd1City = .GetString("Add1City")
+          mAdd1State = .GetString("Add1State")
+          mAdd1Zip = .GetString("Add1Zip")
+          mAdd2L1 = .GetString("Add2L1")
+          mAdd2L2 = .GetString("Add2L2")
+          mAdd2City = .GetString("Add2City")
+          mAdd2State = .GetString("Add2State")
+          mAdd2Zip = .GetString("Add2Zip")
+          mPhonNum1 = .GetString("PhonNum1")
+          mPhonNum2 = .GetString("PhonNum2")
+          mPhonNum3 = .GetString("PhonNum3")
+          mPhonNum4 = .GetString("PhonNum4")
+          mPhonNum5 = .GetString("PhonNum5")
+          mPhonNum6 = .GetString("PhonNum6")
+          mPhonNot1 = .GetString("PhonNot1")
+          mPhonNot2 = .GetString("PhonNot2")
+          mPhonNot3 = .GetString("PhonNot3")
+          mPhonNot4 = .GetString("PhonNot4")
+          mPhonNot5 = .GetString("PhonNot5")
+          mPhonNot6 = .GetString("PhonNot6")
+          mGLDiscountLevel = .GetInt32("GLDiscountLevel")
+          mEmpRate = .GetDecimal("EmpRate")
+          mPhonExt1 = .GetString("PhonExt1")
+          mPhonExt2 = .GetString("PhonExt2")
+          mPhonExt3 = .GetString("PhonExt3")
+          mPhonExt4 = .GetString("PhonExt4")
+          mPhonExt5 = .GetString("PhonExt5")
+          mPhonExt6 = .GetString("PhonExt6")
+          mProfileEA = .GetString("ProfileEA")
+          mDisplayName = .GetString("DisplayName")
+          mPIN = .GetString("PIN")
+          mTerms = .GetString("Terms")
+          mDueDays = .GetInt32("DueDays")
+          mDaysTillLate = .GetInt32("DaysTillLate")
+          mExported = .GetSmartDate("Exported")
+        End With
+      End While
+    Finally
+      dplocation.CloseReader(dr)
+    End Try
 
     ' The fields above bypass the setters, so MarkOld clears the state the load would otherwise
     ' look like, and a later Save goes to updateProfile rather than addProfile. The rules are

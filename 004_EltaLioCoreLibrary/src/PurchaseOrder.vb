@@ -341,64 +341,67 @@ Imports CSLA.DataPortal
 
         dr = cn.GetReader(cmd)
 
-        While dr.Read
-            Select Case dr("Type").ToString
-                Case "POPrefix"
+        Try
+            While dr.Read
+                Select Case dr("Type").ToString
+                    Case "POPrefix"
 
-                    'Check if "None" was picked in the setup screen
-                    If dr("Description").ToString <> "None" Then
-                        'Use first characters of last name
-                        If Val(dr("Description").ToString) <> 0 Then
-                            ' A numeric description N takes the first N characters of the
-                            ' customer's last name. For example, "3" with "Johnson" gives "Joh".
-                            ' Any other text is used as the prefix as it stands.
-                            PONumber = Left(mParent.CustomerL1, CInt(Val(dr("Description").ToString))) & PONumber
-                            'Use plain old text
-                        Else
-                            PONumber = dr("Description").ToString & PONumber
+                        'Check if "None" was picked in the setup screen
+                        If dr("Description").ToString <> "None" Then
+                            'Use first characters of last name
+                            If Val(dr("Description").ToString) <> 0 Then
+                                ' A numeric description N takes the first N characters of the
+                                ' customer's last name. For example, "3" with "Johnson" gives "Joh".
+                                ' Any other text is used as the prefix as it stands.
+                                PONumber = Left(mParent.CustomerL1, CInt(Val(dr("Description").ToString))) & PONumber
+                                'Use plain old text
+                            Else
+                                PONumber = dr("Description").ToString & PONumber
+                            End If
                         End If
-                    End If
 
-                Case "POStart"
+                    Case "POStart"
 
-                    'Check if "None" was picked in the setup screen
-                    If dr("Description").ToString <> "None" Then
+                        'Check if "None" was picked in the setup screen
+                        If dr("Description").ToString <> "None" Then
 
-                        If dr("Description").ToString = "WOPO" Then
-                            'Workorder Style PO Number will come from this workorder's number
-                            Dim intSeq As Integer = mParent.PurchaseOrders.Count
+                            If dr("Description").ToString = "WOPO" Then
+                                'Workorder Style PO Number will come from this workorder's number
+                                Dim intSeq As Integer = mParent.PurchaseOrders.Count
 
-                            'Add a sequence number onto WO style PO if there are already POs attached to this work order
-                            If mParent.PurchaseOrders.Count > 0 Then
-                                ' The first PO on work order 1050 gets "1050". When two POs are
-                                ' already attached, the sequence starts at 2 and tries "1050-2",
-                                ' "1050-3" and so on until no attached PO uses that number. The
-                                ' check uses only the prefix read before this row.
-                                While mParent.PurchaseOrders.Contains(PONumber & mParent.Number & "-" & intSeq.ToString)
-                                    intSeq += 1
-                                End While
+                                'Add a sequence number onto WO style PO if there are already POs attached to this work order
+                                If mParent.PurchaseOrders.Count > 0 Then
+                                    ' The first PO on work order 1050 gets "1050". When two POs are
+                                    ' already attached, the sequence starts at 2 and tries "1050-2",
+                                    ' "1050-3" and so on until no attached PO uses that number. The
+                                    ' check uses only the prefix read before this row.
+                                    While mParent.PurchaseOrders.Contains(PONumber & mParent.Number & "-" & intSeq.ToString)
+                                        intSeq += 1
+                                    End While
 
-                                PONumber &= mParent.Number & "-" & intSeq.ToString
+                                    PONumber &= mParent.Number & "-" & intSeq.ToString
+
+                                Else
+                                    PONumber &= mParent.Number
+                                End If
 
                             Else
-                                PONumber &= mParent.Number
+                                'Numerical Sequence
+                                nextStart = (CInt(Val(dr("Description").ToString)) + 1).ToString
+                                PONumber &= nextStart
+                                autoIncrement = True
                             End If
 
-                        Else
-                            'Numerical Sequence
-                            nextStart = (CInt(Val(dr("Description").ToString)) + 1).ToString
-                            PONumber &= nextStart
-                            autoIncrement = True
+
                         End If
 
+                End Select
+            End While
 
-                    End If
-
-            End Select
-        End While
-
-        ' The reader is closed before the update command runs on the same connection.
-        cn.CloseReader(dr)
+        Finally
+            ' The reader is closed before the update command runs on the same connection.
+            cn.CloseReader(dr)
+        End Try
 
         ' Only the numeric scheme writes its new counter back, without the prefix. The work-order
         ' scheme keeps no counter.
@@ -428,11 +431,14 @@ Imports CSLA.DataPortal
         cmd = New SqlCommand("dbo.getPOManager")
         cmd.CommandType = CommandType.StoredProcedure
         dr = cn.GetReader(cmd)
-        While dr.Read
-            ' When several rows are returned, the last one wins.
-            mPOManager = dr("Notes").ToString
-        End While
-        cn.CloseReader(dr)
+        Try
+            While dr.Read
+                ' When several rows are returned, the last one wins.
+                mPOManager = dr("Notes").ToString
+            End While
+        Finally
+            cn.CloseReader(dr)
+        End Try
 
 
         ' A DaysTillLate of 0 leaves Due empty. A value of 10 sets Due to today plus 10 days.
@@ -476,17 +482,23 @@ Imports CSLA.DataPortal
             .Parameters.Add("@POIndexNo", mPOIndex)
         End With
         dr2 = cn.GetReader(cmd)
-        mPOLines = POLines.GetPOLines(Me, dr2)
-        cn.CloseReader(dr2)
+        Try
+            mPOLines = POLines.GetPOLines(Me, dr2)
+        Finally
+            cn.CloseReader(dr2)
+        End Try
 
         'Get default notes contact
         cmd = New SqlCommand("dbo.getPOManager")
         cmd.CommandType = CommandType.StoredProcedure
         dr2 = cn.GetReader(cmd)
-        While dr2.Read
-            mPOManager = dr2.GetString("Notes")
-        End While
-        cn.CloseReader(dr2)
+        Try
+            While dr2.Read
+                mPOManager = dr2.GetString("Notes")
+            End While
+        Finally
+            cn.CloseReader(dr2)
+        End Try
 
 
         ' Marking the order old makes the next Update call dbo.updatePO instead of dbo.addPO.

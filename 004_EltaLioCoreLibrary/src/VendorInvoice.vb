@@ -389,8 +389,11 @@ Public Class VendorInvoice
         cmdSQL.CommandType = CommandType.StoredProcedure
         cmdSQL.Parameters.Add("@CostingID", mCostingID)
         Dim dr1 As SafeDataReader = db.GetReader(cmdSQL)
-        mLines = VILines.GetVILines(Me, dr1)
-        db.CloseReader(dr1)
+        Try
+            mLines = VILines.GetVILines(Me, dr1)
+        Finally
+            db.CloseReader(dr1)
+        End Try
         ' MarkOld comes before CheckRules, so the uniqueness rule treats the fetched row as this
         ' invoice's own. It fails only if a second row exists.
         MarkOld()

@@ -67,13 +67,13 @@ Public Class Lineitem
     End Function
 
     Overloads Function Equals(ByVal obj As Lineitem) As Boolean
-        Return Me.GetHashCode = obj.GetHashCode
+        Return ID = obj.ID AndAlso Me.PartNumber = obj.PartNumber AndAlso Me.Description = obj.Description
     End Function
 
     ''' <summary>
     ''' Hashes ID, PartNumber and Description joined as text, e.g. ID 5, "A1", "Bolt" hashes
     ''' "5A1Bolt". The hash changes whenever any of them changes, so a line must not sit in a
-    ''' hashed collection across such edits. Equals compares these hashes.
+    ''' hashed collection across such edits. Equals compares these fields.
     ''' </summary>
     Public Overrides Function GetHashCode() As Integer
         Return (ID & Me.PartNumber & Me.Description).GetHashCode

@@ -564,8 +564,8 @@ Public Class FileLocation
 
     Public Overloads Function Equals(ByVal obj As FileLocation) As Boolean
 
-        ' Equality is decided by comparing hash codes, and obj must not be Nothing.
-        Return (GetHashCode() = obj.GetHashCode())
+        ' Equality compares the file type and location, and obj must not be Nothing.
+        Return (FileType = obj.FileType AndAlso FileLocation = obj.FileLocation)
 
     End Function
 
@@ -692,7 +692,7 @@ Public Class CompanyInfo
 
     Public Overloads Function Equals(ByVal obj As CompanyInfo) As Boolean
 
-        Return (GetHashCode() = obj.GetHashCode())
+        Return (CompanyName = obj.CompanyName)
 
     End Function
 

@@ -382,12 +382,11 @@ Imports EltaLio.Core.DataAccess
     End Function
 
     ''' <summary>
-    ''' Lines compare equal when ID, Description and PartNumber concatenate to the same hash.
+    ''' Lines compare equal when ID, Description and PartNumber each match.
     ''' Unsaved lines all have ID 0, so two new lines with the same text are equal.
     ''' </summary>
     Public Overloads Function Equals(ByVal obj As POLine) As Boolean
-        ' Compare two objects by comparing their hashcodes.
-        Return GetHashCode.Equals(obj.GetHashCode)
+        Return ID = obj.ID AndAlso Description = obj.Description AndAlso PartNumber = obj.PartNumber
     End Function
 
     Public Overrides Function GetHashCode() As Integer
@@ -825,8 +824,7 @@ End Class
     End Function
 
     Public Overloads Function Equals(ByVal obj As OtherCost) As Boolean
-        ' Compare two objects by comparing their hashcodes.
-        Return GetHashCode.Equals(obj.GetHashCode)
+        Return ID = obj.ID AndAlso PartNumber = obj.PartNumber AndAlso Description = obj.Description
     End Function
 
     Public Overrides Function GetHashCode() As Integer

@@ -282,9 +282,8 @@ Imports CSLA.DataPortal
     End Function
 
     Public Overloads Function Equals(ByVal obj As PurchaseOrder) As Boolean
-        ' Equality compares the hash of the index, number and vendor name strung together. For
-        ' example, index 0, number "P7" and vendor "Acme" give "0P7Acme".
-        Return Me.GetHashCode = obj.GetHashCode
+        ' Equality compares the index, number and vendor name.
+        Return mPOIndex = obj.mPOIndex AndAlso mPONum = obj.mPONum AndAlso mVendor.CompanyName = obj.mVendor.CompanyName
     End Function
 
     Public Overrides Function GetHashCode() As Integer

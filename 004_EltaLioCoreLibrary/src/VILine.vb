@@ -342,7 +342,7 @@ Public Class VILine
 		Return "Line# " & LineNumber & " " & Description & " Part# " & PartNumber
 	End Function
 	Public Overloads Function Equals(ByVal obj As VILine) As Boolean
-		Return Me.GetHashCode = obj.GetHashCode
+		Return mLineID = obj.mLineID AndAlso Description = obj.Description AndAlso PartNumber = obj.PartNumber
 	End Function
 	Public Overrides Function GetHashCode() As Integer
 		Return (CType(mLineID, String) & Description & PartNumber).GetHashCode

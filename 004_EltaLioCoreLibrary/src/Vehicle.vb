@@ -276,11 +276,10 @@ Public Class Vehicle
         Return Me.ServiceItemDescriptionL1()
     End Function
     ''' <summary>
-    ''' Two vehicles are equal when their hash codes match, so the result follows the fields in
-    ''' GetHashCode.
+    ''' Two vehicles are equal when the fields in GetHashCode match.
     ''' </summary>
     Public Overloads Function Equals(ByVal obj As Vehicle) As Boolean
-        Return Me.GetHashCode.Equals(obj.GetHashCode)
+        Return Me.VehicleID = obj.VehicleID AndAlso Me.ServiceItemDescriptionL1 = obj.ServiceItemDescriptionL1 AndAlso Me.WOID = obj.WOID
     End Function
     Public Overrides Function GetHashCode() As Integer
         ' The hash text is VehicleID, the L1 description and WOID joined together. VehicleID 7,

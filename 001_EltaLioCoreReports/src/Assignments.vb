@@ -130,7 +130,9 @@ Public Class AssignmentsForTech
         Dim s As SizeF
         Dim g As Graphics = e.Graphics
 
-        brush = New Pen(e.ForeColor).Brush
+        Using pn As New Pen(e.ForeColor)
+            brush = pn.Brush
+        End Using
 
         'the column header font
         fnt = New Font(e.Font.FontFamily, 10, FontStyle.Bold, GraphicsUnit.Point)
@@ -160,6 +162,7 @@ Public Class AssignmentsForTech
         ' 0.05.
         Utility.DrawSolidLine(y1, y2 - g.MeasureString("A", fnt).Height, e, Area)
         fnt.Dispose()
+        brush.Dispose()
 
         g = Nothing
 
@@ -322,7 +325,9 @@ Public Class Assignments
         Dim s As SizeF
         Dim g As Graphics = e.Graphics
 
-        brush = New Pen(e.ForeColor).Brush
+        Using pn As New Pen(e.ForeColor)
+            brush = pn.Brush
+        End Using
 
         'the column header font
         fnt = New Font(e.Font.FontFamily, 10, FontStyle.Bold, GraphicsUnit.Point)
@@ -345,6 +350,8 @@ Public Class Assignments
         y1 = 0.001
         y2 = y
         Utility.DrawSolidLine(y1, y2 - g.MeasureString("A", fnt).Height, e, Area)
+        fnt.Dispose()
+        brush.Dispose()
 
         g = Nothing
 
@@ -512,7 +519,9 @@ Public Class AssignmentForTechAll
         Dim s As SizeF
         Dim g As Graphics = e.Graphics
 
-        brush = New Pen(e.ForeColor).Brush
+        Using pn As New Pen(e.ForeColor)
+            brush = pn.Brush
+        End Using
 
         'the column header font
         fnt = New Font(e.Font.FontFamily, 10, FontStyle.Bold, GraphicsUnit.Point)
@@ -538,6 +547,8 @@ Public Class AssignmentForTechAll
         y1 = 0.001
         y2 = y
         Utility.DrawSolidLine(y1, y2 - g.MeasureString("A", fnt).Height, e, Area)
+        fnt.Dispose()
+        brush.Dispose()
 
         g = Nothing
 

@@ -142,6 +142,7 @@ Public Class PartLabels
         Utility.DrawLeftText(LanguageService.GetString("PartLabels_Line") & " " & Line.LineNumber.ToString(), Left, Top + LineHeight * 2.0!, e)
         Utility.DrawLeftFittedTextE(Line.PartNumber, Left + 0.8!, Top + LineHeight * 2.0!, Width - 0.8!, LineHeight, e)
         Utility.DrawLeftFittedTextE(Line.Description, Left, Top + LineHeight * 3.0!, Width, LineHeight, e)
+        BoldFont.Dispose()
     End Sub
 
     ''' <summary>

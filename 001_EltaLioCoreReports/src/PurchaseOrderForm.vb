@@ -128,6 +128,7 @@ Public Class PurchaseOrderForm
             .PageFooterHeight = 0
             .PageHeaderHeight = g.MeasureString("A", .PageHeaderFont).Height
             .DetailLineHeight = g.MeasureString("A", .DefaultFont).Height
+            g.Dispose()
 
             ' PrintDocument margins are in hundredths of an inch, so 50 gives half-inch
             ' margins.

@@ -167,6 +167,7 @@ Public Module Utility
         Dim myPen As New Pen(e.ForeColor, LineWidth)
 
         e.Graphics.DrawLine(myPen, Area.Left, Area.Top, Area.Right, Area.Top)
+        myPen.Dispose()
 
     End Sub
 
@@ -175,6 +176,7 @@ Public Module Utility
         Dim myPen As New Pen(e.ForeColor, LineWidth)
 
         e.Graphics.DrawLine(myPen, Area.Left, Area.Bottom, Area.Right, Area.Bottom)
+        myPen.Dispose()
 
     End Sub
 
@@ -200,6 +202,7 @@ Public Module Utility
 
         Dim BorderPen As New Pen(LineColor, LineWidth)
         e.Graphics.DrawRectangle(BorderPen, Area.Left, Area.Top, Area.Width, Area.Height)
+        BorderPen.Dispose()
 
     End Sub
 
@@ -230,7 +233,10 @@ Public Module Utility
 
         format.Alignment = StringAlignment.Center
 
-        DrawString(s, e.Font, New Pen(e.ForeColor).Brush, left, top, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, e.Font, myBrush, left, top, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -244,7 +250,10 @@ Public Module Utility
 
         format.Alignment = StringAlignment.Far
 
-        DrawString(s, e.Font, New Pen(e.ForeColor).Brush, left, top, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, e.Font, myBrush, left, top, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -258,7 +267,10 @@ Public Module Utility
 
         format.Trimming = StringTrimming.EllipsisCharacter
 
-        DrawString(s, e.Font, New Pen(e.ForeColor).Brush, left, top, width, height, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, e.Font, myBrush, left, top, width, height, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -272,7 +284,10 @@ Public Module Utility
 
         format.Trimming = StringTrimming.EllipsisCharacter
 
-        DrawString(s, e.Font, New Pen(e.ForeColor).Brush, left, top, width, height, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, e.Font, myBrush, left, top, width, height, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -285,7 +300,10 @@ Public Module Utility
 
         format.Trimming = StringTrimming.EllipsisCharacter
 
-        DrawString(s, e.Font, New Pen(e.ForeColor).Brush, left, top, width, height, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, e.Font, myBrush, left, top, width, height, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -300,7 +318,10 @@ Public Module Utility
 
         format.Trimming = StringTrimming.Character
 
-        DrawString(s, e.Font, New Pen(e.ForeColor).Brush, left, top, width, height, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, e.Font, myBrush, left, top, width, height, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -313,7 +334,10 @@ Public Module Utility
 
         format.Trimming = StringTrimming.Character
 
-        DrawString(s, e.Font, New Pen(e.ForeColor).Brush, left, top, width, height, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, e.Font, myBrush, left, top, width, height, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -326,7 +350,10 @@ Public Module Utility
 
         format.Trimming = StringTrimming.Character
 
-        DrawString(s, e.Font, New Pen(e.ForeColor).Brush, left, top, width, height, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, e.Font, myBrush, left, top, width, height, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -342,7 +369,10 @@ Public Module Utility
 
         Dim format As New StringFormat
 
-        DrawString(s, font, New Pen(e.ForeColor).Brush, left, top, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, font, myBrush, left, top, format, e)
+        End Using
+        format.Dispose()
 
 
     End Sub
@@ -353,7 +383,10 @@ Public Module Utility
 
         format.Alignment = StringAlignment.Center
 
-        DrawString(s, font, New Pen(e.ForeColor).Brush, left, top, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, font, myBrush, left, top, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -364,7 +397,10 @@ Public Module Utility
 
         format.Alignment = StringAlignment.Far
 
-        DrawString(s, font, New Pen(e.ForeColor).Brush, left, top, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, font, myBrush, left, top, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -376,7 +412,10 @@ Public Module Utility
 
         format.Trimming = StringTrimming.EllipsisCharacter
 
-        DrawString(s, font, New Pen(e.ForeColor).Brush, left, top, width, height, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, font, myBrush, left, top, width, height, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -390,7 +429,10 @@ Public Module Utility
 
         format.Trimming = StringTrimming.EllipsisCharacter
 
-        DrawString(s, font, New Pen(e.ForeColor).Brush, left, top, width, height, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, font, myBrush, left, top, width, height, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -403,7 +445,10 @@ Public Module Utility
 
         format.Trimming = StringTrimming.EllipsisCharacter
 
-        DrawString(s, font, New Pen(e.ForeColor).Brush, left, top, width, height, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, font, myBrush, left, top, width, height, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -415,7 +460,10 @@ Public Module Utility
 
         format.Trimming = StringTrimming.Character
 
-        DrawString(s, font, New Pen(e.ForeColor).Brush, left, top, width, height, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, font, myBrush, left, top, width, height, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -428,7 +476,10 @@ Public Module Utility
 
         format.Trimming = StringTrimming.Character
 
-        DrawString(s, font, New Pen(e.ForeColor).Brush, left, top, width, height, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, font, myBrush, left, top, width, height, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -441,7 +492,10 @@ Public Module Utility
 
         format.Trimming = StringTrimming.Character
 
-        DrawString(s, font, New Pen(e.ForeColor).Brush, left, top, width, height, format, e)
+        Using myBrush As New SolidBrush(e.ForeColor)
+            DrawString(s, font, myBrush, left, top, width, height, format, e)
+        End Using
+        format.Dispose()
 
     End Sub
 
@@ -458,6 +512,7 @@ Public Module Utility
         Dim format As New StringFormat
 
         DrawString(s, font, brush, left, top, format, e)
+        format.Dispose()
 
     End Sub
 
@@ -468,6 +523,7 @@ Public Module Utility
         format.Alignment = StringAlignment.Center
 
         DrawString(s, font, brush, left, top, format, e)
+        format.Dispose()
 
     End Sub
 
@@ -479,6 +535,7 @@ Public Module Utility
         format.Alignment = StringAlignment.Far
 
         DrawString(s, font, brush, left, top, format, e)
+        format.Dispose()
 
     End Sub
 
@@ -491,6 +548,7 @@ Public Module Utility
         format.Trimming = StringTrimming.EllipsisCharacter
 
         DrawString(s, font, brush, left, top, width, height, format, e)
+        format.Dispose()
 
     End Sub
 
@@ -505,6 +563,7 @@ Public Module Utility
         format.Trimming = StringTrimming.EllipsisCharacter
 
         DrawString(s, font, brush, left, top, width, height, format, e)
+        format.Dispose()
 
     End Sub
 
@@ -518,6 +577,7 @@ Public Module Utility
         format.Trimming = StringTrimming.EllipsisCharacter
 
         DrawString(s, font, brush, left, top, width, height, format, e)
+        format.Dispose()
 
     End Sub
 
@@ -530,6 +590,7 @@ Public Module Utility
         format.Trimming = StringTrimming.Character
 
         DrawString(s, font, brush, left, top, width, height, format, e)
+        format.Dispose()
 
     End Sub
 
@@ -543,6 +604,7 @@ Public Module Utility
         format.Trimming = StringTrimming.Character
 
         DrawString(s, font, brush, left, top, width, height, format, e)
+        format.Dispose()
 
     End Sub
 
@@ -556,6 +618,7 @@ Public Module Utility
         format.Trimming = StringTrimming.Character
 
         DrawString(s, font, brush, left, top, width, height, format, e)
+        format.Dispose()
 
     End Sub
 

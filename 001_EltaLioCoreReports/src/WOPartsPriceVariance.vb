@@ -225,6 +225,8 @@ Public Class WOPartsPriceVariance
                 End Select
                 br.Dispose()
                 pn.Dispose()
+                centerFormat.Dispose()
+                lf.Dispose()
             End With
             index += 1
             e.HasMoreRecords = True
@@ -278,6 +280,7 @@ Public Class WOPartsPriceVariance
             boldFont.Dispose()
             br.Dispose()
             pn.Dispose()
+            centerFormat.Dispose()
 
         End With
     End Sub
@@ -302,6 +305,9 @@ Public Class WOPartsPriceVariance
 
             ' The rule is drawn one default-font line down, under the column captions.
             Utility.DrawSolidLine(0.001F, .MeasureString("A", e.Font).Height, e, Area)
+            br.Dispose()
+            pn.Dispose()
+            centerFormat.Dispose()
 
         End With
 

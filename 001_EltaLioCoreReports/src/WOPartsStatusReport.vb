@@ -227,7 +227,8 @@ Public Class WOPartsStatusReport
 
     Private Sub DrawReturnLine(ByVal ReturnLine As ReturnLine, ByVal e As ReportPageEventArgs, ByVal area As RectangleF)
         With e.Graphics
-            Dim LinePen As Brush = (New Pen(e.ForeColor)).Brush
+            Dim LinePenSource As New Pen(e.ForeColor)
+            Dim LinePen As Brush = LinePenSource.Brush
 
             Dim ColFormatR As New StringFormat
             ColFormatR.Alignment = StringAlignment.Far
@@ -250,6 +251,10 @@ Public Class WOPartsStatusReport
 
             .DrawString(Format(ReturnLine.Qty, "0.00"), e.Font, LinePen, area.Left + area.Width + colQty, area.Top, ColFormatR)
             .DrawString(Format(ReturnLine.Cost, "C"), e.Font, LinePen, area.Left + area.Width + colAmount, area.Top, ColFormatR)
+            LinePen.Dispose()
+            LinePenSource.Dispose()
+            ColFormatR.Dispose()
+            ColFormatC.Dispose()
         End With
     End Sub
 
@@ -260,7 +265,8 @@ Public Class WOPartsStatusReport
 
     Private Sub WOPartsStatus_PageHeader(ByVal sender As Object, ByVal e As ReportPageEventArgs, ByVal Area As System.Drawing.RectangleF) Handles MyBase.PageHeader
         With e.Graphics
-            Dim LinePen As Brush = (New Pen(e.ForeColor, 0.001!)).Brush
+            Dim LinePenSource As New Pen(e.ForeColor, 0.001!)
+            Dim LinePen As Brush = LinePenSource.Brush
 
             Dim ColFormatR As New StringFormat
             ColFormatR.Alignment = StringAlignment.Far
@@ -279,6 +285,9 @@ Public Class WOPartsStatusReport
             .DrawString(LanguageService.GetString("WOPartsStatusReport_Amount"), e.Font, LinePen, Area.Left + Area.Width + colAmount, Area.Top, ColFormatR)
 
             Utility.DrawSolidLine(0.001!, .MeasureString("A", e.Font).Height, e, Area)
+            LinePen.Dispose()
+            LinePenSource.Dispose()
+            ColFormatR.Dispose()
         End With
     End Sub
 
@@ -287,7 +296,8 @@ Public Class WOPartsStatusReport
         Call Utility.DrawReportSubHeader(LanguageService.GetString("WOPartsStatusReport_SortedByLineNumber"), e, Area)
 
         With e.Graphics
-            Dim LinePen As Brush = (New Pen(e.ForeColor)).Brush
+            Dim LinePenSource As New Pen(e.ForeColor)
+            Dim LinePen As Brush = LinePenSource.Brush
 
             Dim HeaderFont As New Font(e.Font.FontFamily, 10.0!, FontStyle.Bold, GraphicsUnit.Point)
 
@@ -324,6 +334,9 @@ Public Class WOPartsStatusReport
 
             TextFont.Dispose()
             HeaderFont.Dispose()
+            LinePen.Dispose()
+            LinePenSource.Dispose()
+            ColFormatR.Dispose()
 
         End With
     End Sub
@@ -334,7 +347,8 @@ Public Class WOPartsStatusReport
     ''' </summary>
     Private Sub WOPartsStatus_DetailLine(ByVal sender As Object, ByVal e As ReportPageEventArgs, ByVal Area As System.Drawing.RectangleF) Handles MyBase.DetailLine
         With e.Graphics
-            Dim LinePen As Brush = (New Pen(e.ForeColor)).Brush
+            Dim LinePenSource As New Pen(e.ForeColor)
+            Dim LinePen As Brush = LinePenSource.Brush
 
             Select Case Stage
                 Case Stages.Received
@@ -413,13 +427,16 @@ Public Class WOPartsStatusReport
                     e.HasMorePages = False
             End Select
 
+            LinePen.Dispose()
+            LinePenSource.Dispose()
         End With
 
     End Sub
 
     Private Sub WOPartsStatus_GroupFooter1(ByVal sender As Object, ByVal e As ReportPageEventArgs, ByVal Area As System.Drawing.RectangleF) Handles MyBase.GroupFooter1
         With e.Graphics
-            Dim LinePen As Brush = (New Pen(e.ForeColor)).Brush
+            Dim LinePenSource As New Pen(e.ForeColor)
+            Dim LinePen As Brush = LinePenSource.Brush
 
             Dim ColFormatR As New StringFormat
             ColFormatR.Alignment = StringAlignment.Far
@@ -459,6 +476,9 @@ Public Class WOPartsStatusReport
 
             End Select
 
+            LinePen.Dispose()
+            LinePenSource.Dispose()
+            ColFormatR.Dispose()
         End With
 
     End Sub
@@ -509,8 +529,11 @@ Public Class WOPartsStatusReport
 
             ' strHeader stays empty when Done was reached, so no heading is drawn then.
             If strHeader <> "" Then
-                .DrawString(strHeader, e.Font, LinePen.Brush, Area.Left, Area.Top)
+                Using LinePenBrush As Brush = LinePen.Brush
+                    .DrawString(strHeader, e.Font, LinePenBrush, Area.Left, Area.Top)
+                End Using
             End If
+            LinePen.Dispose()
         End With
 
     End Sub

@@ -482,6 +482,7 @@ Partial Public Class PartsManagement
                     Else
                         mWorkorder.CancelEdit()
                     End If
+                    editPO.Dispose()
                     RefreshValues()
 
                 Case "VendorInvoices"
@@ -493,6 +494,7 @@ Partial Public Class PartsManagement
                     Else
                         mWorkorder.CancelEdit()
                     End If
+                    editVI.Dispose()
                     RefreshValues()
 
                 Case "OtherCosts"
@@ -505,6 +507,7 @@ Partial Public Class PartsManagement
                     Else
                         mWorkorder.CancelEdit()
                     End If
+                    editMiscCost.Dispose()
                     RefreshValues()
             End Select
 

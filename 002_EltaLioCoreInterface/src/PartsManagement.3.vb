@@ -562,6 +562,7 @@ Partial Public Class PartsManagement
                 Else
                     mWorkorder.CancelEdit()
                 End If
+                frmVI.Dispose()
 
                 RefreshValues()
                 ' Keeps the item disabled until the next selection change re-evaluates it.

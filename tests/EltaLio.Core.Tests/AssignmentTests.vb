@@ -3,7 +3,7 @@ Imports System.Drawing.Printing
 Imports EltaLio.Core.Reports
 
 ''' <summary>
-''' Issue 16: technician assignments (IEltaLio.ShowAssignments) and their reports, on the sample data:
+''' Technician assignments (IEltaLio.ShowAssignments) and their reports, on the sample data:
 ''' WO 1001 (entry 1) has Body Labor for Tom Baker (7); WO 1002 (entry 2) Body Labor for Tom and Refinish
 ''' Labor for Lisa Nguyen (8).
 ''' </summary>

@@ -4,7 +4,7 @@ Imports EltaLio.Core.Reports
 Imports Dest = EltaLio.Core.Interface.IEltaLio.PrintDestinations
 
 ''' <summary>
-''' Issue 9: SendMail and the PO e-mail through the local SMTP server that the mail host the code
+''' SendMail and the PO e-mail through the local SMTP server that the mail host the code
 ''' names resolves to; each message it takes is one file in $ELTALIO_MAILDIR/new.
 ''' </summary>
 Public Class MailTests

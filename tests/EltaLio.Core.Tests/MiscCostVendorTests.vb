@@ -1,6 +1,6 @@
 ''' <summary>
-''' Issue 14: misc costs and adding a vendor in Parts Management, entered through IEltaLio.ShowPartsManagement;
-''' with issue 7's vendor menu dispatch (menu captions from LanguageService, AddNewVendor choosing on the caption).
+''' Misc costs and adding a vendor in Parts Management, entered through IEltaLio.ShowPartsManagement;
+''' with the vendor menu dispatch (menu captions from LanguageService, AddNewVendor choosing on the caption).
 ''' </summary>
 Public Class MiscCostVendorTests
 

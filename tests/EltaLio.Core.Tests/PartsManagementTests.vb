@@ -3,7 +3,7 @@ Imports Janus.Windows.ExplorerBar
 Imports Janus.Windows.GridEX
 
 ''' <summary>
-''' Parts Management jobs (issues 10 and 13) through VBExtender.ShowPartsManagement on the sample
+''' Parts Management jobs through VBExtender.ShowPartsManagement on the sample
 ''' data: work order 1002 (entry 2) has PO 1000 (lines 1-2 received on invoice VT-5521, line 2 returned,
 ''' line 3 back ordered), one misc cost and one return.
 ''' </summary>
@@ -22,7 +22,7 @@ Public Class PartsManagementTests
   End Function
 #End Region
 
-#Region " Issue 10 "
+#Region " Open, save and close "
   <Fact>
   Public Sub OpenAndBrowseShowsEveryViewFilterAndEditor()
     Dim h As IEltaLio = Db.Host()
@@ -184,7 +184,7 @@ Public Class PartsManagementTests
   End Sub
 #End Region
 
-#Region " Issue 13 "
+#Region " Backorders, returns and removals "
   <Fact>
   Public Sub BackorderMarksThePOLineAndRefusesALineNotOrdered()
     Dim h As IEltaLio = Db.Host()
@@ -281,7 +281,7 @@ Public Class PartsManagementTests
   End Sub
 #End Region
 
-#Region " Layout and reports (issues 8 and 6) "
+#Region " Layout and reports "
   ''' <summary>Closing saves the window and grid settings to PartsManagement.xml; the next opening restores them.</summary>
   <Fact>
   Public Sub ClosingSavesTheWindowAndGridSettingsAndTheNextOpeningRestoresThem()

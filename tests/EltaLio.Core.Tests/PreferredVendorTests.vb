@@ -2,7 +2,7 @@ Imports System.Linq
 Imports Janus.Windows.GridEX
 
 ''' <summary>
-''' Issue 15: the preferred vendor list (IEltaLio.EditPreferredVendors) and the AddPreferredVendors window,
+''' The preferred vendor list (IEltaLio.EditPreferredVendors) and the AddPreferredVendors window,
 ''' on the sample data: FORD - Metro Ford Parts (3) and Ace Aftermarket Supply (5), TOYOTA - Valley Toyota Parts (4).
 ''' </summary>
 Public Class PreferredVendorTests

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports EltaLio.Core.Reports
 
 ''' <summary>
-''' The purchase order jobs of issue 11 (order, add lines, edit, mark sent, print) as a user does them in
+''' The purchase order jobs (order, add lines, edit, mark sent, print) as a user does them in
 ''' Parts Management and EditPO, then the rules they rest on.
 ''' </summary>
 Public Class PurchaseOrderTests

@@ -3,7 +3,7 @@ Imports EltaLio.Core.Reports
 Imports Dest = EltaLio.Core.Interface.IEltaLio.PrintDestinations
 
 ''' <summary>
-''' Issue 6: the reports through VBExtender, on the preview window and the CUPS PDF printer (default
+''' The reports through VBExtender, on the preview window and the CUPS PDF printer (default
 ''' printer; its PDFs land in /var/spool/cups-pdf/user, read back with pdftotext).
 ''' </summary>
 Public Class ReportTests

@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Issue 17: the setup window and user security, entered through IEltaLio.ShowAutoFocusSetup as the host does.
+''' The setup window and user security, entered through IEltaLio.ShowAutoFocusSetup as the host does.
 ''' </summary>
 Public Class SetupTests
 

@@ -1,7 +1,7 @@
 Imports Janus.Windows.GridEX
 
 ''' <summary>
-''' The vendor invoice jobs (issue 12): receive parts, blank invoices, work an invoice in EditVI,
+''' The vendor invoice jobs: receive parts, blank invoices, work an invoice in EditVI,
 ''' through Parts Management and ShowVendorInvoice on the sample data (work order 2: PO 5 and
 ''' invoice 3 "VT-5521" of Valley Toyota Parts, profit 20%).
 ''' </summary>

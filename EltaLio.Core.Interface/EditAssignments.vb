@@ -36,36 +36,36 @@ Public Class EditAssignments
 
     Private Sub EditAssignments_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' setup labels, fonts and colors
-        Dim ucc As New Languages.LanguageService
-        ucc.SetLocaleNow()
-        lblEmployeeList.Text = ucc.GetString("Assignments_lblEmployeeList")
-        lblAssignmentList.Text = ucc.GetString("Assignments_lblAssignmentList")
-        btnAssign.Text = ucc.GetString("Assignments_btnAssign")
-        btnStart.Text = ucc.GetString("Assignments_btnStart")
-        btnDue.Text = ucc.GetString("Assignments_btnDue")
-        btnComplete.Text = ucc.GetString("Assignments_btnComplete")
-        Label1.Text = ucc.GetString("Assignments_Label1")
-        optAll.Text = ucc.GetString("Assignments_optAll")
-        optEmployee.Text = ucc.GetString("Assignments_optEmployee")
-        optNotCompleted.Text = ucc.GetString("Assignments_optNotCompleted")
-        optNotStarted.Text = ucc.GetString("Assignments_optNotStarted")
-        btnPrintMaster.Text = ucc.GetString("Assignments_btnPrintMaster")
-        btnPrintEmployee.Text = ucc.GetString("Assignments_btnPrintEmployee")
-        btnPrintEmplMaster.Text = ucc.GetString("Assignments_btnPrintEmplMaster")
-        btnOkay.Text = ucc.GetString("Assignments_btnOkay")
-        btnCancel.Text = ucc.GetString("Assignments_btnCancel")
-        btnApply.Text = ucc.GetString("Assignments_btnApply")
+        Dim ls As New Languages.LanguageService
+        ls.SetLocaleNow()
+        lblEmployeeList.Text = ls.GetString("Assignments_lblEmployeeList")
+        lblAssignmentList.Text = ls.GetString("Assignments_lblAssignmentList")
+        btnAssign.Text = ls.GetString("Assignments_btnAssign")
+        btnStart.Text = ls.GetString("Assignments_btnStart")
+        btnDue.Text = ls.GetString("Assignments_btnDue")
+        btnComplete.Text = ls.GetString("Assignments_btnComplete")
+        Label1.Text = ls.GetString("Assignments_Label1")
+        optAll.Text = ls.GetString("Assignments_optAll")
+        optEmployee.Text = ls.GetString("Assignments_optEmployee")
+        optNotCompleted.Text = ls.GetString("Assignments_optNotCompleted")
+        optNotStarted.Text = ls.GetString("Assignments_optNotStarted")
+        btnPrintMaster.Text = ls.GetString("Assignments_btnPrintMaster")
+        btnPrintEmployee.Text = ls.GetString("Assignments_btnPrintEmployee")
+        btnPrintEmplMaster.Text = ls.GetString("Assignments_btnPrintEmplMaster")
+        btnOkay.Text = ls.GetString("Assignments_btnOkay")
+        btnCancel.Text = ls.GetString("Assignments_btnCancel")
+        btnApply.Text = ls.GetString("Assignments_btnApply")
 
         ' setup gridAssignments
-        gridAssignments.Tables("").Columns(0).Caption = ucc.GetString("Assignments_Assignment")
+        gridAssignments.Tables("").Columns(0).Caption = ls.GetString("Assignments_Assignment")
         ' Captions are set by column position, so they must follow the column order in the grid
         ' layout: Description, EmployeeID, Assigned, Started, Due, Completed, Notes.
-        gridAssignments.Tables("").Columns(1).Caption = ucc.GetString("Assignments_Employee")
-        gridAssignments.Tables("").Columns(2).Caption = ucc.GetString("Assignments_Assigned")
-        gridAssignments.Tables("").Columns(3).Caption = ucc.GetString("Assignments_Started")
-        gridAssignments.Tables("").Columns(4).Caption = ucc.GetString("Assignments_Due")
-        gridAssignments.Tables("").Columns(5).Caption = ucc.GetString("Assignments_Completed")
-        gridAssignments.Tables("").Columns(6).Caption = ucc.GetString("Assignments_Notes")
+        gridAssignments.Tables("").Columns(1).Caption = ls.GetString("Assignments_Employee")
+        gridAssignments.Tables("").Columns(2).Caption = ls.GetString("Assignments_Assigned")
+        gridAssignments.Tables("").Columns(3).Caption = ls.GetString("Assignments_Started")
+        gridAssignments.Tables("").Columns(4).Caption = ls.GetString("Assignments_Due")
+        gridAssignments.Tables("").Columns(5).Caption = ls.GetString("Assignments_Completed")
+        gridAssignments.Tables("").Columns(6).Caption = ls.GetString("Assignments_Notes")
     End Sub
 
     Public Overloads Sub Show(ByVal WOID As Integer)

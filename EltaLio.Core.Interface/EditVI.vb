@@ -290,8 +290,8 @@ Partial Public Class EditVI
             Case "AddLine"
                 mVI.Parent.BeginEdit()
 
-                Dim formalv As New AddLineToVIPO
-                If formalv.ShowDialog(mVI) = Windows.Forms.DialogResult.OK Then
+                Dim frm As New AddLineToVIPO
+                If frm.ShowDialog(mVI) = Windows.Forms.DialogResult.OK Then
                     Me.gridLines.Refresh()
                     Utility.BindField(Me.lblInvoiceAmt, mVI, "GrandTotal")
                     mVI.Parent.ApplyEdit()

@@ -110,14 +110,14 @@ Partial Public Class PartsManagement
                         CType(gridLines.SelectedItems(i).GetRow.DataRow, Lineitem).ReceiveLine(vi)
                     Next
 
-                    Dim evido As New EditVI
-                    evido.ShowDialog(vi, Me)
-                    If evido.DialogResult = Windows.Forms.DialogResult.OK Then
+                    Dim frmVI As New EditVI
+                    frmVI.ShowDialog(vi, Me)
+                    If frmVI.DialogResult = Windows.Forms.DialogResult.OK Then
                         mWorkorder.ApplyEdit()
                     Else
                         mWorkorder.CancelEdit()
                     End If
-                    evido.Dispose()
+                    frmVI.Dispose()
                     RefreshValues()
                     Me.Cursor = Cursors.Default
                 Else

@@ -130,9 +130,7 @@ Public Class AssignmentsForTech
         Dim s As SizeF
         Dim g As Graphics = e.Graphics
 
-        Using pn As New Pen(e.ForeColor)
-            brush = pn.Brush
-        End Using
+        brush = New SolidBrush(e.ForeColor)
 
         'the column header font
         fnt = New Font(e.Font.FontFamily, 10, FontStyle.Bold, GraphicsUnit.Point)
@@ -176,15 +174,10 @@ Public Class AssignmentsForTech
 
         If index <= mcolLines.Count Then
             Dim a As Assignment
-            Dim brush As Brush
             Dim w As Profile
             Dim format As StringFormat
             Dim format_left As StringFormat
             Dim g As Graphics = e.Graphics
-
-            Using pn As New Pen(e.ForeColor)
-                brush = pn.Brush
-            End Using
 
             format = New StringFormat
             format.Alignment = StringAlignment.Far
@@ -206,7 +199,6 @@ Public Class AssignmentsForTech
             ' Notes take the rest of the line. For example, with Area 7.5 wide, 7.5 - 6.2 = 1.3.
             Utility.DrawLeftFittedTextE(a.Notes, Area.Left + 6.2, Area.Top, Area.Right - 6.2 - Area.Left, Area.Height, e)
 
-            brush.Dispose()
             g = Nothing
             index = index + 1
             e.HasMoreRecords = True
@@ -325,9 +317,7 @@ Public Class Assignments
         Dim s As SizeF
         Dim g As Graphics = e.Graphics
 
-        Using pn As New Pen(e.ForeColor)
-            brush = pn.Brush
-        End Using
+        brush = New SolidBrush(e.ForeColor)
 
         'the column header font
         fnt = New Font(e.Font.FontFamily, 10, FontStyle.Bold, GraphicsUnit.Point)
@@ -364,15 +354,10 @@ Public Class Assignments
 
         If index <= mAssignments.Count Then
             Dim a As Assignment
-            Dim brush As Brush
             Dim w As Profile
             Dim format As StringFormat
             Dim format_left As StringFormat
             Dim g As Graphics = e.Graphics
-
-            Using pn As New Pen(e.ForeColor)
-                brush = pn.Brush
-            End Using
 
             format = New StringFormat
             format.Alignment = StringAlignment.Far
@@ -391,7 +376,6 @@ Public Class Assignments
             Utility.DrawLeftFittedTextC(a.Completed, Area.Left + 5.25, Area.Top, 0.74, Area.Height, e)
             Utility.DrawLeftFittedTextE(a.Notes, Area.Left + 6.2, Area.Top, Area.Right - 6.2 - Area.Left, Area.Height, e)
 
-            brush.Dispose()
             g = Nothing
             index = index + 1
             e.HasMoreRecords = True
@@ -519,9 +503,7 @@ Public Class AssignmentForTechAll
         Dim s As SizeF
         Dim g As Graphics = e.Graphics
 
-        Using pn As New Pen(e.ForeColor)
-            brush = pn.Brush
-        End Using
+        brush = New SolidBrush(e.ForeColor)
 
         'the column header font
         fnt = New Font(e.Font.FontFamily, 10, FontStyle.Bold, GraphicsUnit.Point)
@@ -563,16 +545,11 @@ Public Class AssignmentForTechAll
 
         If index <= mcolLines.Count Then
             Dim a As Assignment
-            Dim brush As Brush
             Dim format As StringFormat
             Dim format_left As StringFormat
             Dim wo As Workorder
             Dim WONumber As Integer
             Dim g As Graphics = e.Graphics
-
-            Using pn As New Pen(e.ForeColor)
-                brush = pn.Brush
-            End Using
 
             format = New StringFormat
             format.Alignment = StringAlignment.Far
@@ -595,7 +572,6 @@ Public Class AssignmentForTechAll
             Utility.DrawLeftFittedTextC(a.Completed, Area.Left + 5.25, Area.Top, 0.74, Area.Height, e)
             Utility.DrawLeftFittedTextE(a.Notes, Area.Left + 6.2, Area.Top, Area.Right - 6.2 - Area.Left, Area.Height, e)
 
-            brush.Dispose()
             g = Nothing
             index = index + 1
             e.HasMoreRecords = True

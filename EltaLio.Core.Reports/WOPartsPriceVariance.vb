@@ -165,8 +165,7 @@ Public Class WOPartsPriceVariance
         ' reports no more records, so an empty list prints no detail lines.
         If index <= Me.colLines.Count Then
             With e.Graphics
-                Dim pn As New System.Drawing.Pen(e.ForeColor)
-                Dim br As System.Drawing.Brush = pn.Brush
+                Dim br As System.Drawing.Brush = New System.Drawing.SolidBrush(e.ForeColor)
 
                 Dim centerFormat As New StringFormat
                 centerFormat.Alignment = StringAlignment.Far
@@ -224,7 +223,6 @@ Public Class WOPartsPriceVariance
                         Utility.DrawRightText(Format(lnitem.ExtendedList, "0.00"), Area.Right + Me.colDiff, Area.Top, e)
                 End Select
                 br.Dispose()
-                pn.Dispose()
                 centerFormat.Dispose()
                 lf.Dispose()
             End With
@@ -246,8 +244,7 @@ Public Class WOPartsPriceVariance
         Utility.DrawReportHeader(ReportInfo.CompanyName, DocumentName, e, Area)
         Utility.DrawReportSubHeader(LanguageService.GetString("WOPartsPriceVariance_SortedByLineNumber"), e, Area)
 
-        Dim pn As New System.Drawing.Pen(e.ForeColor)
-        Dim br As System.Drawing.Brush = pn.Brush
+        Dim br As System.Drawing.Brush = New System.Drawing.SolidBrush(e.ForeColor)
         Dim linestart As Single
         Dim centerFormat As StringFormat
         Dim boldFont As New Font(e.Font.FontFamily, 10, FontStyle.Bold, GraphicsUnit.Point)
@@ -279,7 +276,6 @@ Public Class WOPartsPriceVariance
             .DrawString(Format(mWO.GrandTotal, "C"), boldFont, br, Area.Width + Area.Left, linestart, centerFormat)
             boldFont.Dispose()
             br.Dispose()
-            pn.Dispose()
             centerFormat.Dispose()
 
         End With
@@ -287,8 +283,7 @@ Public Class WOPartsPriceVariance
 
     Private Sub WOPartsPriceVariance_PageHeader(ByVal sender As Object, ByVal e As ReportPageEventArgs, ByVal Area As System.Drawing.RectangleF) Handles Me.PageHeader
         With e.Graphics
-            Dim pn As New Pen(e.ForeColor, 0.001F)
-            Dim br As System.Drawing.Brush = pn.Brush
+            Dim br As System.Drawing.Brush = New System.Drawing.SolidBrush(e.ForeColor)
 
             Dim centerFormat As New StringFormat
             centerFormat.Alignment = StringAlignment.Far
@@ -306,7 +301,6 @@ Public Class WOPartsPriceVariance
             ' The rule is drawn one default-font line down, under the column captions.
             Utility.DrawSolidLine(0.001F, .MeasureString("A", e.Font).Height, e, Area)
             br.Dispose()
-            pn.Dispose()
             centerFormat.Dispose()
 
         End With

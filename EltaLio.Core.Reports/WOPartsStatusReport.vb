@@ -188,8 +188,7 @@ Public Class WOPartsStatusReport
 
     Private Sub DrawLineItem(ByVal Line As Lineitem, ByVal e As ReportPageEventArgs, ByVal Area As RectangleF)
         With e.Graphics
-            Dim LinePenSource As New Pen(e.ForeColor)
-            Dim LinePen As Brush = LinePenSource.Brush
+            Dim LinePen As Brush = New SolidBrush(e.ForeColor)
 
             Dim ColFormatR As New StringFormat
             ColFormatR.Alignment = StringAlignment.Far
@@ -218,7 +217,6 @@ Public Class WOPartsStatusReport
             Utility.DrawRightText(Format(Line.LineAmount1, "C"), Area.Left + Area.Width + colAmount, Area.Top, e)
 
             LinePen.Dispose()
-            LinePenSource.Dispose()
             ColFormatR.Dispose()
             ColFormatC.Dispose()
 
@@ -227,8 +225,7 @@ Public Class WOPartsStatusReport
 
     Private Sub DrawReturnLine(ByVal ReturnLine As ReturnLine, ByVal e As ReportPageEventArgs, ByVal area As RectangleF)
         With e.Graphics
-            Dim LinePenSource As New Pen(e.ForeColor)
-            Dim LinePen As Brush = LinePenSource.Brush
+            Dim LinePen As Brush = New SolidBrush(e.ForeColor)
 
             Dim ColFormatR As New StringFormat
             ColFormatR.Alignment = StringAlignment.Far
@@ -252,7 +249,6 @@ Public Class WOPartsStatusReport
             .DrawString(Format(ReturnLine.Qty, "0.00"), e.Font, LinePen, area.Left + area.Width + colQty, area.Top, ColFormatR)
             .DrawString(Format(ReturnLine.Cost, "C"), e.Font, LinePen, area.Left + area.Width + colAmount, area.Top, ColFormatR)
             LinePen.Dispose()
-            LinePenSource.Dispose()
             ColFormatR.Dispose()
             ColFormatC.Dispose()
         End With
@@ -265,8 +261,7 @@ Public Class WOPartsStatusReport
 
     Private Sub WOPartsStatus_PageHeader(ByVal sender As Object, ByVal e As ReportPageEventArgs, ByVal Area As System.Drawing.RectangleF) Handles MyBase.PageHeader
         With e.Graphics
-            Dim LinePenSource As New Pen(e.ForeColor, 0.001!)
-            Dim LinePen As Brush = LinePenSource.Brush
+            Dim LinePen As Brush = New SolidBrush(e.ForeColor)
 
             Dim ColFormatR As New StringFormat
             ColFormatR.Alignment = StringAlignment.Far
@@ -286,7 +281,6 @@ Public Class WOPartsStatusReport
 
             Utility.DrawSolidLine(0.001!, .MeasureString("A", e.Font).Height, e, Area)
             LinePen.Dispose()
-            LinePenSource.Dispose()
             ColFormatR.Dispose()
         End With
     End Sub
@@ -296,8 +290,7 @@ Public Class WOPartsStatusReport
         Call Utility.DrawReportSubHeader(LanguageService.GetString("WOPartsStatusReport_SortedByLineNumber"), e, Area)
 
         With e.Graphics
-            Dim LinePenSource As New Pen(e.ForeColor)
-            Dim LinePen As Brush = LinePenSource.Brush
+            Dim LinePen As Brush = New SolidBrush(e.ForeColor)
 
             Dim HeaderFont As New Font(e.Font.FontFamily, 10.0!, FontStyle.Bold, GraphicsUnit.Point)
 
@@ -335,7 +328,6 @@ Public Class WOPartsStatusReport
             TextFont.Dispose()
             HeaderFont.Dispose()
             LinePen.Dispose()
-            LinePenSource.Dispose()
             ColFormatR.Dispose()
 
         End With
@@ -347,9 +339,6 @@ Public Class WOPartsStatusReport
     ''' </summary>
     Private Sub WOPartsStatus_DetailLine(ByVal sender As Object, ByVal e As ReportPageEventArgs, ByVal Area As System.Drawing.RectangleF) Handles MyBase.DetailLine
         With e.Graphics
-            Dim LinePenSource As New Pen(e.ForeColor)
-            Dim LinePen As Brush = LinePenSource.Brush
-
             Select Case Stage
                 Case Stages.Received
                     If mRcvIndex <= mcolReceived.Count Then
@@ -426,17 +415,13 @@ Public Class WOPartsStatusReport
                     e.HasMoreRecords = False
                     e.HasMorePages = False
             End Select
-
-            LinePen.Dispose()
-            LinePenSource.Dispose()
         End With
 
     End Sub
 
     Private Sub WOPartsStatus_GroupFooter1(ByVal sender As Object, ByVal e As ReportPageEventArgs, ByVal Area As System.Drawing.RectangleF) Handles MyBase.GroupFooter1
         With e.Graphics
-            Dim LinePenSource As New Pen(e.ForeColor)
-            Dim LinePen As Brush = LinePenSource.Brush
+            Dim LinePen As Brush = New SolidBrush(e.ForeColor)
 
             Dim ColFormatR As New StringFormat
             ColFormatR.Alignment = StringAlignment.Far
@@ -477,7 +462,6 @@ Public Class WOPartsStatusReport
             End Select
 
             LinePen.Dispose()
-            LinePenSource.Dispose()
             ColFormatR.Dispose()
         End With
 

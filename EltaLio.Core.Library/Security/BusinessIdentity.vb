@@ -109,8 +109,6 @@ Public Class BusinessIdentity
         Do While dr.Read
           mRoles.Add(dr.GetString(0))
         Loop
-        'If user has no roles then give them admin role
-        If mRoles.Count = 0 Then mRoles.Add("admin")
       Finally
         dataConnection.CloseReader(dr)
       End Try

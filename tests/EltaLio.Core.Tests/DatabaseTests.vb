@@ -9,6 +9,10 @@ Public Class DatabaseTests
     Ui.Run(Sub() Assert.True(Thread.CurrentPrincipal.IsInRole("Admin")))
     Dim h As IEltaLio = New VBExtender
     Assert.Throws(Of SqlException)(Sub() h.Login("admin", "wrong", "EltaLio", Db.Server))
+    ' A user with no privileges gets no role.
+    Db.Scalar("DELETE FROM UserPrivs WHERE UserID = 'clerk'")
+    Ui.Run(Sub() h.Login("clerk", "clerk", Db.Database, Db.Server))
+    Ui.Run(Sub() Assert.False(Thread.CurrentPrincipal.IsInRole("admin")))
   End Sub
 
   <Fact>

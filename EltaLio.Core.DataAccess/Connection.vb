@@ -114,9 +114,9 @@ Public Class Connection
       cm.CommandType = CommandType.Text
     End If
     Dim i As Integer
-    ' Parameters are positional, added in array order. An empty array adds none.
+    ' Parameter i is named @p0, @p1, ... in array order, as the SQL names them. An empty array adds none.
     For i = 0 To Parms.Length - 1
-      cm.Parameters.Add("?", Parms(i))
+      cm.Parameters.Add("@p" & i, Parms(i))
       ' Size is the text length, e.g. "abc" gives 3. DBNull has no length, so it is skipped.
       If cm.Parameters.Item(i).DbType = DbType.String AndAlso Parms(i) IsNot DBNull.Value Then
         cm.Parameters.Item(cm.Parameters.Count - 1).Size = _

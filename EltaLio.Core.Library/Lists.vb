@@ -622,7 +622,7 @@ Public Class FileLocation
         Dim cnDB As New Connection(False)
 
         ' Open Connection
-        sdrCompanyInfo = cnDB.GetReader("SELECT FileLocation FROM FileLocations WHERE FileType = ?", _Crit.FileType)
+        sdrCompanyInfo = cnDB.GetReader("SELECT FileLocation FROM FileLocations WHERE FileType = @p0", _Crit.FileType)
 
         Try
             ' If several rows share a FileType, the last one read wins.
@@ -1216,7 +1216,7 @@ Public Class PreferredVendorList
         Dim cnDB As New Connection(False)
 
         ' Open Connection
-        sdrCustomers = cnDB.GetReader("SELECT PV.VendorID, P.LastName FROM PreferredVendor PV, Profile P WHERE PV.VehicleMake = ? AND PV.VendorID = P.ProfileNumber ORDER BY P.LastName", _Crit.Make)
+        sdrCustomers = cnDB.GetReader("SELECT PV.VendorID, P.LastName FROM PreferredVendor PV, Profile P WHERE PV.VehicleMake = @p0 AND PV.VendorID = P.ProfileNumber ORDER BY P.LastName", _Crit.Make)
 
         Try
             While sdrCustomers.Read

@@ -62,6 +62,8 @@ Public Class AddPreferredVendors
         Dim rdr As CSLA.Data.SafeDataReader = Nothing
         Try
             Dim CurrentNode As TreeNode = e.Node
+            ' The expanded vendor becomes the selected one, which Add puts the listed makes under.
+            trvListVendors.SelectedNode = CurrentNode
             For Each tvn In CurrentNode.Nodes
                 ' Doubling quotes keeps O'NEIL inside the SQL literal as 'O''NEIL'.
                 TreeNodeString &= "'" & tvn.Text.Replace("'", "''") & "', "
@@ -93,6 +95,8 @@ Public Class AddPreferredVendors
         Dim myConn As New DataAccess.Connection(False)
         Dim myIndices As ListView.SelectedIndexCollection = lvwListVehicleMake.SelectedIndices
         Dim CurrentNode As TreeNode = trvListVendors.SelectedNode
+        ' With a make selected, its vendor takes the makes.
+        If CurrentNode.Parent IsNot Nothing Then CurrentNode = CurrentNode.Parent
         Try
             ' Items are removed only after every insert, since myIndices follows the list's live
             ' selection.

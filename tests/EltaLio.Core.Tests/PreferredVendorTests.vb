@@ -91,7 +91,7 @@ Public Class PreferredVendorTests
     Assert.Contains("FORD", CStr(Db.Scalar("SELECT EditDescription FROM EditNotes WHERE Action = 'Remove Vehicle Make'")))
   End Sub
 
-  ''' <summary>Expanding a vendor lists the makes not linked to that vendor, whichever node is selected.</summary>
+  ''' <summary>Expanding a vendor selects it and lists the makes not linked to it, whichever node was selected.</summary>
   <Fact>
   Public Sub AddPreferredVendorsExpandsAVendorAndAddsTheChosenMakes()
     Db.Host()
@@ -105,7 +105,9 @@ Public Class PreferredVendorTests
                                       f.trvListVendors.SelectedNode = metro
                                       valley.Expand()
                                       Assert.Equal("FORD", String.Join("|", (From i As ListViewItem In f.lvwListVehicleMake.Items Select i.Text)))
-                                      f.trvListVendors.SelectedNode = valley
+                                      Assert.Same(valley, f.trvListVendors.SelectedNode)
+                                      ' With a make of the vendor selected, the makes go to that vendor.
+                                      f.trvListVendors.SelectedNode = valley.Nodes(0)
                                       f.lvwListVehicleMake.Items(0).Selected = True
                                       Raise(f.lvwListVehicleMake, "OnClick", EventArgs.Empty)
                                       f.cmdAddToVendor.PerformClick()
@@ -118,6 +120,7 @@ Public Class PreferredVendorTests
              f.ShowDialog()
            End Sub)
     Assert.Equal(1, Count("VehicleMake = 'FORD' AND VendorID = 4"))
+    Assert.Equal("ACE AFTERMARKET SUPPLY|METRO FORD PARTS|VALLEY TOYOTA PARTS", String.Join("|", From d As Collections.DictionaryEntry In PreferredVendorList.GetList("ford").BindableList Select d.Key))
   End Sub
 
 End Class

@@ -110,15 +110,15 @@ Public Class AssignmentsForTech
     End Sub
 
     ''' <summary>
-    ''' The name comes from the first matching line. With no match it comes from the work order's
-    ''' first assignment, and Item(0) requires the work order to have at least one.
+    ''' The name comes from the first matching line. With no match it comes from the employee's
+    ''' profile.
     ''' </summary>
     Private Sub Assignments_ReportHeader(ByVal sender As Object, ByVal e As EltaLio.Core.Reports.ReportPageEventArgs, ByVal Area As System.Drawing.RectangleF) Handles Me.ReportHeader
         Dim w As Profile
         If mcolLines.Count > 0 Then
             w = CType(mcolLines.Item(1), Assignment).GetEmployee
         Else
-            w = mAssignments.Item(0).GetEmployee
+            w = Profile.GetProfile(mEmployeeID)
         End If
         Utility.DrawReportHeader(ReportInfo.CompanyName, DocumentName & " for " & mWO.Number.ToString, e, Area)
         Utility.DrawReportSubHeader("Employee " & w.FullName, e, Area)
@@ -489,9 +489,8 @@ Public Class AssignmentForTechAll
 
     Private Sub Assignments_ReportHeader(ByVal sender As Object, ByVal e As EltaLio.Core.Reports.ReportPageEventArgs, ByVal Area As System.Drawing.RectangleF) Handles Me.ReportHeader
         Dim w As Profile
-        ' The name comes from the unfiltered list, so it still shows when every task is finished.
-        ' Item(0) requires the employee to have at least one assignment.
-        w = mAssignments.Item(0).GetEmployee
+        ' The name comes from the employee, so it still shows when every task is finished.
+        w = Profile.GetProfile(mEmployeeID)
         Utility.DrawReportHeader(ReportInfo.CompanyName, DocumentName, e, Area)
         Utility.DrawReportSubHeader("Employee " & w.FullName, e, Area)
 

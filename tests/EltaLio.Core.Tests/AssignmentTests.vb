@@ -133,6 +133,26 @@ Public Class AssignmentTests
                   "AssignmentForTechAll Workorder Assignments 1 1"}, got)
   End Sub
 
+  ''' <summary>Both employee reports print for an employee with no assignments, headed with that employee's name.</summary>
+  <Fact>
+  Public Sub EmployeeReportsPrintForAnEmployeeWithNoAssignments()
+    Dim h As IEltaLio = Db.Host()
+    Db.Scalar("DELETE FROM Assignments WHERE EmployeeID = 8")
+    For Each report As String In {"btnPrintEmployee", "btnPrintEmplMaster"}
+      Ui.When(Of EditAssignments)(Sub(f)
+                                    f.lbEmployees.SelectedValue = "8"
+                                    Ui.When(Function(x) TypeOf x Is frmPreview AndAlso Not (From o As Form In Application.OpenForms Where o.Visible AndAlso o.Text = "Printing").Any,
+                                            Sub(p)
+                                              CType(p, frmPreview).Document.Print()
+                                              p.Close()
+                                            End Sub)
+                                    CType(f.Controls.Find(report, True)(0), Button).PerformClick()
+                                    f.btnCancel.PerformClick()
+                                  End Sub)
+      Assert.Contains("Employee Nguyen, Lisa", New ReportTests().Printed(Sub() h.ShowAssignments(2), "Workorder Assignments"))
+    Next
+  End Sub
+
   <Fact>
   Public Sub AssignWithNoTaskSelectedAddsNothing()
     Dim h As IEltaLio = Db.Host()

@@ -241,6 +241,9 @@ Public Class Users_Security
 
         Catch e As Exception
 
+        Finally
+            If sqlReader IsNot Nothing Then sqlReader.Close()
+            SQLConnection.Close()
         End Try
     End Sub
 
